@@ -264,7 +264,7 @@ Public Class Menu
     Private Sub DatabaseMaintenance()
         ' The dialog is created only when the first table needs a rebuild and is closed after the
         ' commit.
-        Dim progress As Progress = Nothing
+        Dim progress As ProgressCounter = Nothing
         Dim tableDefines As Dictionary(Of String, TableDefine) = LoadTableDefineXml()
         Dim tableCreateSqls As New Dictionary(Of String, String)
 
@@ -377,7 +377,7 @@ Public Class Menu
                         alterFlag = True
                         ' 速度低下した感じがしたら進捗ダイアログ表示
                         If progress Is Nothing Then
-                            progress = New Progress()
+                            progress = New ProgressCounter()
                             progress.Show()
                         End If
                     End If
@@ -398,7 +398,7 @@ Public Class Menu
                         alterFlag = True
                         ' 速度低下した感じがしたら進捗ダイアログ表示
                         If progress Is Nothing Then
-                            progress = New Progress()
+                            progress = New ProgressCounter()
                             progress.Show()
                         End If
                     End If

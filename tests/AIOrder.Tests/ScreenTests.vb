@@ -1,23 +1,3 @@
-Imports System.Reflection
-
-''' <summary>Calls a control's private member, as Windows Forms does for its events.</summary>
-Public Module Privates
-    Public Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
-        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
-    End Function
-
-    Public Function GetPrivate(target As Object, name As String) As Object
-        Dim t As Type = target.GetType()
-        Do
-            Dim p As PropertyInfo = t.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(target)
-            Dim f As FieldInfo = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(target)
-            t = t.BaseType
-        Loop
-    End Function
-End Module
-
 Public Class BaseFormTests
 
     Private Class KeyForm

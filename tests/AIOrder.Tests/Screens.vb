@@ -1,0 +1,78 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' Helpers for driving the programs' screens: their private members, as Windows Forms calls
+''' them, and the modal dialogs and messages they open.
+''' </summary>
+Public Module Screens
+    Public Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
+    End Function
+
+    Public Function GetPrivate(target As Object, name As String) As Object
+        Dim t As Type = target.GetType()
+        Do
+            Dim p As PropertyInfo = t.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(target)
+            Dim f As FieldInfo = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(target)
+            t = t.BaseType
+        Loop
+    End Function
+
+    ''' <summary>The program's My.Settings, read or written by name.</summary>
+    Public Function Setting(program As Assembly, name As String) As Object
+        Dim settings As Object = program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        Return settings.GetType().GetProperty(name).GetValue(settings)
+    End Function
+
+    Public Sub SetSetting(program As Assembly, name As String, value As Object)
+        Dim settings As Object = program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        settings.GetType().GetProperty(name).SetValue(settings, value)
+    End Sub
+
+    ''' <summary>Copies the data files that Menu ships into the run folder.</summary>
+    Public Sub CopyRunFiles()
+        Dim source As String = AppDomain.CurrentDomain.BaseDirectory
+        For Each name As String In {"main.xml", "se.xml", "table_define.xml", Path.Combine("x64", "vcruntime140.dll"), Path.Combine("x86", "vcruntime140.dll")}
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(name)))
+            File.Copy(Path.Combine(source, name), name, True)
+        Next
+    End Sub
+End Module
+
+''' <summary>
+''' While it lives, closes every message box, keeping its text in Messages, and hands every other
+''' modal dialog to the answer given.
+''' </summary>
+Public Class DialogAnswers
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly _answer As Action(Of Form)
+    Private ReadOnly _timer As New Timer With {.Interval = 50}
+    Private ReadOnly _answered As New HashSet(Of Form)
+
+    Public Sub New(Optional answer As Action(Of Form) = Nothing)
+        _answer = answer
+        AddHandler _timer.Tick, AddressOf OnTick
+        _timer.Start()
+    End Sub
+
+    Private Sub OnTick(sender As Object, e As EventArgs)
+        For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not form.Modal OrElse Not form.Visible Then Continue For
+            If form.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(GetPrivate(form, "msgbox_text")))
+                form.Close()
+            ElseIf _answer IsNot Nothing AndAlso _answered.Add(form) Then
+                form.BeginInvoke(New Action(Sub() _answer(form)))
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _timer.Dispose()
+    End Sub
+End Class
