@@ -52,7 +52,7 @@ Partial Class AO1011T
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.psgOrderList.DataSource = Nothing
-        Me.psgOrderList.EnterMoveDirection = Cyrilor.PsGridView.MoveDirection.Right
+        Me.psgOrderList.EnterMoveDirection = Cyrilor.PsGridView.MoveDirection.Horizontal
         Me.psgOrderList.Font = New System.Drawing.Font("メイリオ", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.psgOrderList.HeaderDataSource = Nothing
         Me.psgOrderList.Location = New System.Drawing.Point(12, 115)

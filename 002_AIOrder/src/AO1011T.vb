@@ -504,7 +504,7 @@ Public Class AO1011T
         ' An empty seller code shows every seller. lnkFilter rebuilds the same condition whenever
         ' the filter changes.
         If _sellerCode <> String.Empty Then
-            _tableView.RowFilter = String.Format("seller_code = {0}", _sellerCode)
+            _tableView.RowFilter = String.Format("seller_code = {0}", DBUtil.Q(_sellerCode))
         End If
         psgOrderList.DataSource = _tableView
         psgOrderList.ChangeData()
@@ -577,32 +577,33 @@ Public Class AO1011T
     ''' </summary>
     Private Sub psgOrderList_Click(ByVal sender As Object, ByVal e As EventArgs, ByVal sourceRow As Integer, ByVal row As Integer, ByVal column As Integer, ByVal tier As Integer) Handles psgOrderList.Click
         If column >= 1 AndAlso column <= 7 Then
-            ' sourceRow indexes _tableData, not the filtered and sorted view.
+            ' sourceRow indexes _tableData, not the filtered and sorted view. Columns 1-7 show the
+            ' diary suffixes 8-14.
             Dim dr As DataRow = _tableData.Rows(sourceRow)
             Dim tmp As DataTable
 
             If tier = 0 Then '売上の場合
 
                 Dim dlg = New ChoiceDiary("007")
-                If dr(String.Format("sell_quantity_diary{0}_code", column)) IsNot DBNull.Value Then
-                    dlg.DiaryContentKey = dr(String.Format("sell_quantity_diary{0}_code", column))
+                If dr(String.Format("sell_quantity_diary{0}_code", column + 7)) IsNot DBNull.Value Then
+                    dlg.DiaryContentKey = dr(String.Format("sell_quantity_diary{0}_code", column + 7))
                 End If
                 If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' An empty key clears all four fields, so the cell returns to default colors.
                     If dlg.DiaryContentKey = String.Empty Then
-                        dr(String.Format("sell_quantity_diary{0}_code", column)) = DBNull.Value
-                        dr(String.Format("sell_quantity_diary{0}_name", column)) = DBNull.Value
-                        dr(String.Format("sell_quantity_diary{0}_back_color", column)) = DBNull.Value
-                        dr(String.Format("sell_quantity_diary{0}_fore_color", column)) = DBNull.Value
+                        dr(String.Format("sell_quantity_diary{0}_code", column + 7)) = DBNull.Value
+                        dr(String.Format("sell_quantity_diary{0}_name", column + 7)) = DBNull.Value
+                        dr(String.Format("sell_quantity_diary{0}_back_color", column + 7)) = DBNull.Value
+                        dr(String.Format("sell_quantity_diary{0}_fore_color", column + 7)) = DBNull.Value
                     Else
-                        dr(String.Format("sell_quantity_diary{0}_code", column)) = dlg.DiaryContentKey
+                        dr(String.Format("sell_quantity_diary{0}_code", column + 7)) = dlg.DiaryContentKey
                         tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("007"), DBUtil.Q(dlg.DiaryContentKey)))
                         ' If the code has no master row, the code is stored and the previous name
                         ' and colors are kept.
                         If tmp.Rows.Count > 0 Then
-                            dr(String.Format("sell_quantity_diary{0}_name", column)) = tmp.Rows(0)("name")
-                            dr(String.Format("sell_quantity_diary{0}_back_color", column)) = tmp.Rows(0)("value1")
-                            dr(String.Format("sell_quantity_diary{0}_fore_color", column)) = tmp.Rows(0)("value2")
+                            dr(String.Format("sell_quantity_diary{0}_name", column + 7)) = tmp.Rows(0)("name")
+                            dr(String.Format("sell_quantity_diary{0}_back_color", column + 7)) = tmp.Rows(0)("value1")
+                            dr(String.Format("sell_quantity_diary{0}_fore_color", column + 7)) = tmp.Rows(0)("value2")
                         End If
                     End If
                     psgOrderList.ChangeData()
@@ -611,22 +612,22 @@ Public Class AO1011T
             ElseIf tier = 1 Then '入荷の場合
 
                 Dim dlg = New ChoiceDiary("008")
-                If dr(String.Format("arrive_quantity_diary{0}_code", column)) IsNot DBNull.Value Then
-                    dlg.DiaryContentKey = dr(String.Format("arrive_quantity_diary{0}_code", column))
+                If dr(String.Format("arrive_quantity_diary{0}_code", column + 7)) IsNot DBNull.Value Then
+                    dlg.DiaryContentKey = dr(String.Format("arrive_quantity_diary{0}_code", column + 7))
                 End If
                 If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                     If dlg.DiaryContentKey = String.Empty Then
-                        dr(String.Format("arrive_quantity_diary{0}_code", column)) = DBNull.Value
-                        dr(String.Format("arrive_quantity_diary{0}_name", column)) = DBNull.Value
-                        dr(String.Format("arrive_quantity_diary{0}_back_color", column)) = DBNull.Value
-                        dr(String.Format("arrive_quantity_diary{0}_fore_color", column)) = DBNull.Value
+                        dr(String.Format("arrive_quantity_diary{0}_code", column + 7)) = DBNull.Value
+                        dr(String.Format("arrive_quantity_diary{0}_name", column + 7)) = DBNull.Value
+                        dr(String.Format("arrive_quantity_diary{0}_back_color", column + 7)) = DBNull.Value
+                        dr(String.Format("arrive_quantity_diary{0}_fore_color", column + 7)) = DBNull.Value
                     Else
-                        dr(String.Format("arrive_quantity_diary{0}_code", column)) = dlg.DiaryContentKey
+                        dr(String.Format("arrive_quantity_diary{0}_code", column + 7)) = dlg.DiaryContentKey
                         tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("008"), DBUtil.Q(dlg.DiaryContentKey)))
                         If tmp.Rows.Count > 0 Then
-                            dr(String.Format("arrive_quantity_diary{0}_name", column)) = tmp.Rows(0)("name")
-                            dr(String.Format("arrive_quantity_diary{0}_back_color", column)) = tmp.Rows(0)("value1")
-                            dr(String.Format("arrive_quantity_diary{0}_fore_color", column)) = tmp.Rows(0)("value2")
+                            dr(String.Format("arrive_quantity_diary{0}_name", column + 7)) = tmp.Rows(0)("name")
+                            dr(String.Format("arrive_quantity_diary{0}_back_color", column + 7)) = tmp.Rows(0)("value1")
+                            dr(String.Format("arrive_quantity_diary{0}_fore_color", column + 7)) = tmp.Rows(0)("value2")
                         End If
                     End If
                     psgOrderList.ChangeData()
@@ -635,22 +636,22 @@ Public Class AO1011T
             ElseIf tier = 2 Then '発注の場合
 
                 Dim dlg = New ChoiceDiary("009")
-                If dr(String.Format("order_quantity_diary{0}_code", column)) IsNot DBNull.Value Then
-                    dlg.DiaryContentKey = dr(String.Format("order_quantity_diary{0}_code", column))
+                If dr(String.Format("order_quantity_diary{0}_code", column + 7)) IsNot DBNull.Value Then
+                    dlg.DiaryContentKey = dr(String.Format("order_quantity_diary{0}_code", column + 7))
                 End If
                 If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                     If dlg.DiaryContentKey = String.Empty Then
-                        dr(String.Format("order_quantity_diary{0}_code", column)) = DBNull.Value
-                        dr(String.Format("order_quantity_diary{0}_name", column)) = DBNull.Value
-                        dr(String.Format("order_quantity_diary{0}_back_color", column)) = DBNull.Value
-                        dr(String.Format("order_quantity_diary{0}_fore_color", column)) = DBNull.Value
+                        dr(String.Format("order_quantity_diary{0}_code", column + 7)) = DBNull.Value
+                        dr(String.Format("order_quantity_diary{0}_name", column + 7)) = DBNull.Value
+                        dr(String.Format("order_quantity_diary{0}_back_color", column + 7)) = DBNull.Value
+                        dr(String.Format("order_quantity_diary{0}_fore_color", column + 7)) = DBNull.Value
                     Else
-                        dr(String.Format("order_quantity_diary{0}_code", column)) = dlg.DiaryContentKey
+                        dr(String.Format("order_quantity_diary{0}_code", column + 7)) = dlg.DiaryContentKey
                         tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("009"), DBUtil.Q(dlg.DiaryContentKey)))
                         If tmp.Rows.Count > 0 Then
-                            dr(String.Format("order_quantity_diary{0}_name", column)) = tmp.Rows(0)("name")
-                            dr(String.Format("order_quantity_diary{0}_back_color", column)) = tmp.Rows(0)("value1")
-                            dr(String.Format("order_quantity_diary{0}_fore_color", column)) = tmp.Rows(0)("value2")
+                            dr(String.Format("order_quantity_diary{0}_name", column + 7)) = tmp.Rows(0)("name")
+                            dr(String.Format("order_quantity_diary{0}_back_color", column + 7)) = tmp.Rows(0)("value1")
+                            dr(String.Format("order_quantity_diary{0}_fore_color", column + 7)) = tmp.Rows(0)("value2")
                         End If
                     End If
                     psgOrderList.ChangeData()
@@ -662,8 +663,8 @@ Public Class AO1011T
     Private Sub psgOrderList_EditBoxKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs, ByVal sourceRow As Integer, ByVal row As Integer, ByVal column As Integer, ByVal tier As Integer) Handles psgOrderList.EditBoxKeyDown
         If e.KeyCode = Keys.Enter Then
             If column >= 12 AndAlso column <= 18 AndAlso tier = 2 Then
-                ' The grid column minus 4 gives the suffix, e.g. column 12 gives 8.
-                Dim col As Integer = column - 4
+                ' The grid column plus 3 gives the suffix, e.g. column 12 gives 15.
+                Dim col As Integer = column + 3
                 Dim arriveCol As Integer
                 Dim dr As DataRow = _tableData.Rows(sourceRow)
                 Dim orderQuantity As Integer = dr(String.Format("order_quantity{0}", col))
@@ -672,8 +673,8 @@ Public Class AO1011T
                 ' for a Wednesday arrival gives 2, so the arrival is written two suffixes later.
                 Dim cnt As Integer = _arriveDate.Subtract(_orderDate).Days
                 arriveCol = col + cnt
-                ' Arrival suffixes above 14 are not written here.
-                If arriveCol <= 14 Then
+                ' Arrival suffixes above 21 are not written here.
+                If arriveCol <= 21 Then
                     dr(String.Format("arrive_quantity{0}", arriveCol)) = orderQuantity * quantityPerOrderUnit
                     psgOrderList.ChangeData()
                 End If
@@ -704,7 +705,7 @@ Public Class AO1011T
 
             ' The seller condition goes in first so every later word is joined with " and ".
             If _sellerCode <> String.Empty Then
-                sql1 = String.Format("seller_code = {0}", _sellerCode)
+                sql1 = String.Format("seller_code = {0}", DBUtil.Q(_sellerCode))
                 sql2 = " and "
             End If
 
@@ -803,11 +804,11 @@ Public Class AO1011T
     End Sub
 
     Private Sub ToggleMoveDirection()
-        If psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Right Then
-            psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Down
+        If psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Horizontal Then
+            psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Vertical
             FunctionGuide(3) = "縦移動"
-        ElseIf psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Down Then
-            psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Right
+        ElseIf psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Vertical Then
+            psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Horizontal
             FunctionGuide(3) = "横移動"
         End If
     End Sub
@@ -894,8 +895,8 @@ Public Class AO1011T
 
             Dim cnt As Integer = 0
             For Each drv As DataRow In _tableView.ToTable.Rows
-                ' Rows that already have a value in order_quantity8 are skipped.
-                If drv("order_quantity8") Is DBNull.Value Then
+                ' Rows that already have a value in order_quantity15 are skipped.
+                If drv("order_quantity15") Is DBNull.Value Then
                     ' 12 is the first order column. "@@rownum" minus 1 is used as the index into
                     ' _tableData, so that column is treated as 1-based.
                     OrderQuantityAutoCalc(12, drv("@@rownum") - 1)
@@ -1163,12 +1164,12 @@ Public Class AO1011T
 
             For Each dr As Object In _tableData.Rows
                 Dim janCode As String = dr.Item("jan_code")
-                For i As Integer = 8 To 14
+                For i As Integer = 0 To 6
 
                     ' For each day, three diary tiers are written: 1 = sales, 2 = arrivals, 3 =
                     ' orders. A code is upserted by checking for the row first, and a null code
                     ' deletes the row, so a note cleared on screen is removed from t_diary.
-                    If dr.Item(String.Format("sell_quantity_diary{0}_code", i + 1)) IsNot DBNull.Value Then
+                    If dr.Item(String.Format("sell_quantity_diary{0}_code", i + 8)) IsNot DBNull.Value Then
 
                         'テーブルにデータがあればUpdate、なければInsertする。
                         sql = String.Format("select 'X' from t_diary where jan_code = {0} and eos_code = {1} and diary_date = {2} and tier = 1",
@@ -1184,7 +1185,7 @@ Public Class AO1011T
                                        DBUtil.Q(dr.Item("jan_code")),
                                        DBUtil.Q(dr.Item("eos_code")),
                                        DBUtil.Q(_prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")),
-                                       DBUtil.Q(dr.Item(String.Format("sell_quantity_diary{0}_code", i + 1)))
+                                       DBUtil.Q(dr.Item(String.Format("sell_quantity_diary{0}_code", i + 8)))
                                        )
                             db.TransExecuteNonQuery(sql)
                         Else
@@ -1192,7 +1193,7 @@ Public Class AO1011T
                                        DBUtil.Q(dr.Item("jan_code")),
                                        DBUtil.Q(dr.Item("eos_code")),
                                        DBUtil.Q(_prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")),
-                                       DBUtil.Q(dr.Item(String.Format("sell_quantity_diary{0}_code", i + 1)))
+                                       DBUtil.Q(dr.Item(String.Format("sell_quantity_diary{0}_code", i + 8)))
                                        )
                             db.TransExecuteNonQuery(sql)
                         End If
@@ -1205,7 +1206,7 @@ Public Class AO1011T
                         db.TransExecuteNonQuery(sql)
                     End If
 
-                    If dr.Item(String.Format("arrive_quantity_diary{0}_code", i + 1)) IsNot DBNull.Value Then
+                    If dr.Item(String.Format("arrive_quantity_diary{0}_code", i + 8)) IsNot DBNull.Value Then
 
                         'テーブルにデータがあればUpdate、なければInsertする。
                         sql = String.Format("select 'X' from t_diary where jan_code = {0} and eos_code = {1} and diary_date = {2} and tier = 2",
@@ -1219,7 +1220,7 @@ Public Class AO1011T
                                        DBUtil.Q(dr.Item("jan_code")),
                                        DBUtil.Q(dr.Item("eos_code")),
                                        DBUtil.Q(_prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")),
-                                       DBUtil.Q(dr.Item(String.Format("arrive_quantity_diary{0}_code", i + 1)))
+                                       DBUtil.Q(dr.Item(String.Format("arrive_quantity_diary{0}_code", i + 8)))
                                        )
                             db.TransExecuteNonQuery(sql)
                         Else
@@ -1227,7 +1228,7 @@ Public Class AO1011T
                                        DBUtil.Q(dr.Item("jan_code")),
                                        DBUtil.Q(dr.Item("eos_code")),
                                        DBUtil.Q(_prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")),
-                                       DBUtil.Q(dr.Item(String.Format("arrive_quantity_diary{0}_code", i + 1)))
+                                       DBUtil.Q(dr.Item(String.Format("arrive_quantity_diary{0}_code", i + 8)))
                                        )
                             db.TransExecuteNonQuery(sql)
                         End If
@@ -1240,7 +1241,7 @@ Public Class AO1011T
                         db.TransExecuteNonQuery(sql)
                     End If
 
-                    If dr.Item(String.Format("order_quantity_diary{0}_code", i + 1)) IsNot DBNull.Value Then
+                    If dr.Item(String.Format("order_quantity_diary{0}_code", i + 8)) IsNot DBNull.Value Then
 
                         'テーブルにデータがあればUpdate、なければInsertする。
                         sql = String.Format("select 'X' from t_diary where jan_code = {0} and eos_code = {1} and diary_date = {2} and tier = 3",
@@ -1254,7 +1255,7 @@ Public Class AO1011T
                                        DBUtil.Q(dr.Item("jan_code")),
                                        DBUtil.Q(dr.Item("eos_code")),
                                        DBUtil.Q(_prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")),
-                                       DBUtil.Q(dr.Item(String.Format("order_quantity_diary{0}_code", i + 1)))
+                                       DBUtil.Q(dr.Item(String.Format("order_quantity_diary{0}_code", i + 8)))
                                        )
                             db.TransExecuteNonQuery(sql)
                         Else
@@ -1262,7 +1263,7 @@ Public Class AO1011T
                                        DBUtil.Q(dr.Item("jan_code")),
                                        DBUtil.Q(dr.Item("eos_code")),
                                        DBUtil.Q(_prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")),
-                                       DBUtil.Q(dr.Item(String.Format("order_quantity_diary{0}_code", i + 1)))
+                                       DBUtil.Q(dr.Item(String.Format("order_quantity_diary{0}_code", i + 8)))
                                        )
                             db.TransExecuteNonQuery(sql)
                         End If
@@ -1297,7 +1298,7 @@ Public Class AO1011T
                                                 DBUtil.Q(_orderDate.AddDays(i).ToString("yyyy-MM-dd")),
                                                 DBUtil.Q(_arriveDate.AddDays(i).ToString("yyyy-MM-dd")),
                                                 DBUtil.Q(_orderKbn),
-                                                DBUtil.Q(dr.Item(String.Format("order_quantity{0}", i + 8)))
+                                                DBUtil.Q(dr.Item(String.Format("order_quantity{0}", i + 15)))
                                                )
                             db.TransExecuteNonQuery(sql)
                         End If
@@ -1309,7 +1310,7 @@ Public Class AO1011T
                                                 DBUtil.Q(_orderDate.AddDays(i).ToString("yyyy-MM-dd")),
                                                 DBUtil.Q(_arriveDate.AddDays(i).ToString("yyyy-MM-dd")),
                                                 DBUtil.Q(_orderKbn),
-                                                DBUtil.Q(dr.Item(String.Format("order_quantity{0}", i + 8)))
+                                                DBUtil.Q(dr.Item(String.Format("order_quantity{0}", i + 15)))
                                                )
                             db.TransExecuteNonQuery(sql)
                         Else
@@ -1335,7 +1336,7 @@ Public Class AO1011T
     End Sub
 
     ''' <summary>
-    ''' This clears order_quantity8 and the matching arrival cell for visible rows only.
+    ''' This clears order_quantity15 and the matching arrival cell for visible rows only.
     ''' </summary>
     Private Sub ClearOrderQuantity()
         If MsgBox("発注数をクリアします。" + vbCrLf + "よろしいですか?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "AI 発注システム") = MsgBoxResult.Yes Then
@@ -1350,11 +1351,11 @@ Public Class AO1011T
             Dim cnt As Integer = 0
             For Each drv As DataRow In _tableView.ToTable.Rows
                 Dim dr As DataRow = _tableData.Rows(drv("@@rownum") - 1)
-                dr("order_quantity8") = DBNull.Value
-                ' The arrival cell is suffix 8 plus the lead days, e.g. a lead of 2 clears
-                ' arrive_quantity10. Leads of 7 or more clear nothing.
+                dr("order_quantity15") = DBNull.Value
+                ' The arrival cell is suffix 15 plus the lead days, e.g. a lead of 2 clears
+                ' arrive_quantity17. Leads of 7 or more clear nothing.
                 If intervalDays < 7 Then
-                    dr(String.Format("arrive_quantity{0}", 8 + intervalDays)) = DBNull.Value
+                    dr(String.Format("arrive_quantity{0}", 15 + intervalDays)) = DBNull.Value
                 End If
 
                 cnt += 1

@@ -235,7 +235,7 @@ Public Class AO1011T2
         _tableView = New DataView(_tableData)
         _tableView.Sort = "last_sell_date desc, last_sell_quantity desc, jan_code"
         If _sellerCode <> String.Empty Then
-            _tableView.RowFilter = $"seller_code = {_sellerCode}"
+            _tableView.RowFilter = $"seller_code = {DBUtil.Q(_sellerCode)}"
         End If
         Me.psgOrderList.DataSource = _tableView
         Me.psgOrderList.ChangeData()
@@ -256,7 +256,7 @@ Public Class AO1011T2
             Dim filterText As String = String.Empty
             Dim operatorAnd As String = String.Empty
             If _sellerCode <> String.Empty Then
-                filterText = $"seller_code = {_sellerCode}"
+                filterText = $"seller_code = {DBUtil.Q(_sellerCode)}"
                 operatorAnd = " and "
             End If
             If _filterData.itemName <> String.Empty Then
