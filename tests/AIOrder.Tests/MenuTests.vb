@@ -23,10 +23,6 @@ Public Class MenuTests
         Return CType(GetPrivate(menu, "btnMenu" & number), Button)
     End Function
 
-    Private Function Rows(sql As String) As List(Of String)
-        Return DBUtil.ExecuteQuery(sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToList()
-    End Function
-
     <Fact>
     Public Sub StartShowsTheMainMenuAndCreatesEveryTable()
         Using menu As AIOrder.Menu = StartMenu()

@@ -21,6 +21,16 @@ Public Module Screens
         Loop
     End Function
 
+    Public Function Ctl(Of T)(form As Object, name As String) As T
+        Return CType(GetPrivate(form, name), T)
+    End Function
+
+    ''' <summary>Presses a key on a screen, as the keyboard does.</summary>
+    Public Sub PressKey(form As Form, key As Keys)
+        CallPrivate(form, "OnKeyDown", New KeyEventArgs(key))
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The program's My.Settings, read or written by name.</summary>
     Public Function Setting(program As Assembly, name As String) As Object
         Dim settings As Object = program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
@@ -31,6 +41,20 @@ Public Module Screens
         Dim settings As Object = program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
         settings.GetType().GetProperty(name).SetValue(settings, value)
     End Sub
+
+    ''' <summary>
+    ''' A run folder with the tables of table_define.xml, made by Menu, holding the sample shop of
+    ''' data/sample.sql.
+    ''' </summary>
+    Public Sub CreateShop()
+        CopyRunFiles()
+        CallPrivate(New AIOrder.Menu, "DatabaseMaintenance")
+        DBUtil.ExecuteNonQuery(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "sample.sql")))
+    End Sub
+
+    Public Function Rows(sql As String) As List(Of String)
+        Return DBUtil.ExecuteQuery(sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToList()
+    End Function
 
     ''' <summary>Copies the data files that Menu ships into the run folder.</summary>
     Public Sub CopyRunFiles()
@@ -50,6 +74,8 @@ Public Class DialogAnswers
     Implements IDisposable
 
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>Whether a question is answered Yes; else every message box is closed.</summary>
+    Public Property AnswerYes As Boolean
     Private ReadOnly _answer As Action(Of Form)
     Private ReadOnly _timer As New Timer With {.Interval = 50}
     Private ReadOnly _answered As New HashSet(Of Form)
@@ -65,7 +91,12 @@ Public Class DialogAnswers
             If Not form.Modal OrElse Not form.Visible Then Continue For
             If form.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(GetPrivate(form, "msgbox_text")))
-                form.Close()
+                Dim yes As Button = form.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Yes")
+                If AnswerYes AndAlso yes IsNot Nothing Then
+                    yes.PerformClick()
+                Else
+                    form.Close()
+                End If
             ElseIf _answer IsNot Nothing AndAlso _answered.Add(form) Then
                 form.BeginInvoke(New Action(Sub() _answer(form)))
             End If

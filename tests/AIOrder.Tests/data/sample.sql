@@ -24,6 +24,6 @@ insert into t_sell (jan_code, sell_date, quantity, sell_price) values
  ('4909876543214', date('now', '-1 day'), 5, 1490), ('4909876543214', date('now', '-2 day'), 3, 894),
  ('49123456', date('now', '-1 day'), 20, 3960);
 insert into t_stock (jan_code, eos_code, quantity, insert_datetime) values
- ('4901234567894', '1001', 12, datetime('now', 'localtime', 'start of day', '-3 day'));
+ ('4901234567894', '1001', 25, datetime('now', 'localtime', 'start of day', '-3 day'));
 insert into t_order_history (jan_code, eos_code, order_date, arrive_plan_date, order_kbn, order_quantity) values
  ('4901234567894', '1001', strftime('%Y%m%d', 'now', '-4 day'), strftime('%Y%m%d', 'now', '-2 day'), '1', 2);
