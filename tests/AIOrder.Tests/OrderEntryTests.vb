@@ -195,3 +195,58 @@ Public Class OrderGridTests
         End Using
     End Sub
 End Class
+
+Public Class AIOrderGridTests
+    Inherits TestFolder
+
+    Private Const Apple As String = "4901234567894"
+
+    Public Sub New()
+        CreateShop()
+        Using db As New DBUtil
+            AIOrderUtil.CalcAIOrder(db, Today)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditsAreSavedAndTheItemsAIOrderRecalculated()
+        Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
+            form.Show()
+            Application.DoEvents()
+            Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
+            Dim data As DataTable = GetPrivate(form, "_tableData")
+            Assert.Equal(1, grid.DataSource.Count)
+            Dim item As DataRow = data.Select(String.Format("jan_code = '{0}'", Apple))(0)
+            Assert.Equal(4L, item("stock_quantity"))
+
+            PressKey(form, Keys.F1)
+            Assert.Equal("品名順", form.FunctionGuide(1))
+            PressKey(form, Keys.F3)
+            Assert.Equal("縦移動", form.FunctionGuide(3))
+
+            item("stock_quantity") = 30
+            item("manual_order_quantity") = 4
+            item("require_stock") = 3
+            item("quantity_in_box") = 6
+            Using answers As New DialogAnswers
+                PressKey(form, Keys.F9)
+                Assert.Equal({"入力された内容を保存しました。"}, answers.Messages)
+            End Using
+            Assert.Equal({String.Format("{0}|1001|{1:yyyy-MM-dd}|{2:yyyy-MM-dd}|0|4", Apple, Today, Today.AddDays(2))}, Rows("select * from t_order"))
+            Assert.Equal({String.Format("30|{0:yyyy-MM-dd} 00:00:00", Today)}, Rows("select quantity, insert_datetime from t_stock where jan_code = '" & Apple & "'"))
+            Assert.Equal({"3|6"}, Rows("select require_stock, quantity_in_box from m_item where jan_code = '" & Apple & "'"))
+            Assert.Equal({"30"}, Rows("select stock_quantity from t_ai_order where jan_code = '" & Apple & "'"))
+
+            item = CType(GetPrivate(form, "_tableData"), DataTable).Select(String.Format("jan_code = '{0}'", Apple))(0)
+            Assert.Equal(4L, item("manual_order_quantity"))
+            Using New DialogAnswers With {.AnswerYes = True}
+                PressKey(form, Keys.F10)
+                Assert.True(IsDBNull(item("manual_order_quantity")))
+                PressKey(form, Keys.F11)
+            End Using
+            Assert.Equal(4L, CType(GetPrivate(form, "_tableData"), DataTable).Select(String.Format("jan_code = '{0}'", Apple))(0)("manual_order_quantity"))
+            PressKey(form, Keys.F12)
+            Assert.False(form.Visible)
+        End Using
+    End Sub
+End Class
