@@ -4,7 +4,7 @@
 ''' each later page.
 ''' </summary>
 Public Class PrintCore
-    Inherits PrintCoreBase
+    Implements PrintCoreBase
 
     Private Const ROWS_IN_FIRST_PAGE As Integer = 13
     Private Const ROWS_IN_PAGE As Integer = 18
@@ -19,7 +19,7 @@ Public Class PrintCore
     Private _barcodeType As Integer
     Private _sortOrder As Integer
     Private _maxPage As Integer
-    Public ReadOnly Property MaxPage As Integer
+    Public ReadOnly Property MaxPage As Integer Implements PrintCoreBase.MaxPage
         Get
             Return _maxPage
         End Get
@@ -62,6 +62,8 @@ Public Class PrintCore
         sql = String.Format(
             "select o.jan_code, o.eos_code, i.sell_unit_price, o.order_quantity, i.item_name, i.buy_unit_price, i.quantity_per_order_unit, i.order_unit, i.quantity_in_box from t_order o inner join m_item i on i.jan_code = o.jan_code and i.eos_code = o.eos_code left join m_kbn_name kn4 on kn4.kbn_code = {0} and kn4.name_code = i.bumon_code left join m_kbn_name kn5 on kn5.kbn_code = {1} and kn5.name_code = i.class_code where {2}",
             DBUtil.Q("004"), DBUtil.Q("005"), where)
+        ' The sort order chosen on the screen: 0 by code, 1 by shelf number.
+        sql &= If(_sortOrder = 1, " order by i.shelf_no, o.jan_code", " order by o.jan_code")
         _printData = DBUtil.ExecuteQuery(sql)
 
         ' No rows gives 0 pages. For example, 40 rows leave 27 after page 1, and Ceiling(27 / 18)
@@ -82,7 +84,7 @@ Public Class PrintCore
     ''' Page is 1-based. Every x/y position and both font sizes are multiplied by magnification, so
     ''' the same layout scales as a whole.
     ''' </summary>
-    Public Sub DrawPage(ByVal g As Graphics, ByVal page As Integer, magnification As Single)
+    Public Sub DrawPage(ByVal g As Graphics, ByVal page As Integer, magnification As Single) Implements PrintCoreBase.DrawPage
         Dim strFormatL As New StringFormat
         Dim strFormatR As New StringFormat
         Dim strFormatC As New StringFormat

@@ -79,6 +79,7 @@ Public Class DialogAnswers
     Private ReadOnly _answer As Action(Of Form)
     Private ReadOnly _timer As New Timer With {.Interval = 50}
     Private ReadOnly _answered As New HashSet(Of Form)
+    Private _failure As Exception
 
     Public Sub New(Optional answer As Action(Of Form) = Nothing)
         _answer = answer
@@ -98,12 +99,21 @@ Public Class DialogAnswers
                     form.Close()
                 End If
             ElseIf _answer IsNot Nothing AndAlso _answered.Add(form) Then
-                form.BeginInvoke(New Action(Sub() _answer(form)))
+                form.BeginInvoke(New Action(Sub()
+                                                Try
+                                                    _answer(form)
+                                                Catch ex As Exception
+                                                    _failure = ex
+                                                    form.Close()
+                                                End Try
+                                            End Sub))
             End If
         Next
     End Sub
 
+    ''' <summary>Stops answering; an answer that failed fails the test here.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Dispose()
+        If _failure IsNot Nothing Then Throw New Exception("the answer to a dialog failed", _failure)
     End Sub
 End Class

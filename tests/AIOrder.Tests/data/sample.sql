@@ -1,10 +1,11 @@
 -- Sample shop data for the tests and for trying the programs: sqlite3 bin/aio.db < sample.sql
 -- (after Menu has created the tables). Dates are relative to today.
 insert into m_kbn_name (kbn_code, name_code, name, value1, value2, value3, value4, value5, value6) values
- ('000', '001', '取引先', '', '', '', '', 'リードタイム', '部門'),
+ ('000', '001', '取引先', '', '', '', '', 'リードタイム', '部署'),
  ('000', '004', '発注部門', '部門', '', '', '', '', '必要在庫日数'),
- ('001', 'S01', '青果卸', null, null, null, null, '2', '010'),
- ('001', 'S02', '日配卸', null, null, null, null, '1', '020'),
+ ('001', 'S01', '青果卸', null, null, null, null, '2', '青果課'),
+ ('001', 'S02', '日配卸', null, null, null, null, '1', null),
+ ('010', '01', '中央店', '東京都千代田区1-1', 'ビル1F', '株式会社サンプル', '03-0000-0000', '03-0000-0001', null),
  ('004', '010', '青果', '010', null, null, null, null, null),
  ('004', '020', '日配', '020', null, null, null, null, null),
  ('007', '01', '特売', '3', '2', null, null, null, null),
