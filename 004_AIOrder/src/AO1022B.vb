@@ -149,7 +149,7 @@ Public Class AO1022B
 
             For i As Integer = 1 To 10
 
-                colName = String.Format("value{0}", i)
+                colName = String.Format("Value{0}", i)
                 dpColumn = dgvNameValueList.Columns(colName)
 
                 ' A null heading hides the column, so only the values a category defines are

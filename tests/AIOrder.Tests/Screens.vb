@@ -74,7 +74,7 @@ Public Class DialogAnswers
     Implements IDisposable
 
     Public ReadOnly Messages As New List(Of String)
-    ''' <summary>Whether a question is answered Yes; else every message box is closed.</summary>
+    ''' <summary>Whether a question is answered Yes or No; other message boxes are closed.</summary>
     Public Property AnswerYes As Boolean
     Private ReadOnly _answer As Action(Of Form)
     Private ReadOnly _timer As New Timer With {.Interval = 50}
@@ -92,9 +92,9 @@ Public Class DialogAnswers
             If Not form.Modal OrElse Not form.Visible Then Continue For
             If form.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(GetPrivate(form, "msgbox_text")))
-                Dim yes As Button = form.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Yes")
-                If AnswerYes AndAlso yes IsNot Nothing Then
-                    yes.PerformClick()
+                Dim answer As Button = form.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = If(AnswerYes, "Yes", "No"))
+                If answer IsNot Nothing Then
+                    answer.PerformClick()
                 Else
                     form.Close()
                 End If

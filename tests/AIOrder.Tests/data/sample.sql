@@ -1,8 +1,8 @@
 -- Sample shop data for the tests and for trying the programs: sqlite3 bin/aio.db < sample.sql
 -- (after Menu has created the tables). Dates are relative to today.
 insert into m_kbn_name (kbn_code, name_code, name, value1, value2, value3, value4, value5, value6) values
- ('000', '001', '取引先', '', '', '', '', 'リードタイム', '部署'),
- ('000', '004', '発注部門', '部門', '', '', '', '', '必要在庫日数'),
+ ('000', '001', '取引先', null, null, null, null, 'リードタイム', '部署'),
+ ('000', '004', '発注部門', '部門', null, null, null, null, '必要在庫日数'),
  ('001', 'S01', '青果卸', null, null, null, null, '2', '青果課'),
  ('001', 'S02', '日配卸', null, null, null, null, '1', null),
  ('010', '01', '中央店', '東京都千代田区1-1', 'ビル1F', '株式会社サンプル', '03-0000-0000', '03-0000-0001', null),
