@@ -208,15 +208,18 @@ Public Class AIOrderGridTests
         End Using
     End Sub
 
+    Private Function AppleItem(form As AIOrder.AO1011T2) As DataRow
+        Return CType(GetPrivate(form, "_tableData"), DataTable).Select(String.Format("jan_code = '{0}'", Apple))(0)
+    End Function
+
     <Fact>
     Public Sub EditsAreSavedAndTheItemsAIOrderRecalculated()
         Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
             form.Show()
             Application.DoEvents()
             Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
-            Dim data As DataTable = GetPrivate(form, "_tableData")
             Assert.Equal(1, grid.DataSource.Count)
-            Dim item As DataRow = data.Select(String.Format("jan_code = '{0}'", Apple))(0)
+            Dim item As DataRow = AppleItem(form)
             Assert.Equal(4L, item("stock_quantity"))
 
             PressKey(form, Keys.F1)
@@ -237,14 +240,14 @@ Public Class AIOrderGridTests
             Assert.Equal({"3|6"}, Rows("select require_stock, quantity_in_box from m_item where jan_code = '" & Apple & "'"))
             Assert.Equal({"30"}, Rows("select stock_quantity from t_ai_order where jan_code = '" & Apple & "'"))
 
-            item = CType(GetPrivate(form, "_tableData"), DataTable).Select(String.Format("jan_code = '{0}'", Apple))(0)
+            item = AppleItem(form)
             Assert.Equal(4L, item("manual_order_quantity"))
             Using New DialogAnswers With {.AnswerYes = True}
                 PressKey(form, Keys.F10)
                 Assert.True(IsDBNull(item("manual_order_quantity")))
                 PressKey(form, Keys.F11)
             End Using
-            Assert.Equal(4L, CType(GetPrivate(form, "_tableData"), DataTable).Select(String.Format("jan_code = '{0}'", Apple))(0)("manual_order_quantity"))
+            Assert.Equal(4L, AppleItem(form)("manual_order_quantity"))
             PressKey(form, Keys.F12)
             Assert.False(form.Visible)
         End Using

@@ -37,8 +37,8 @@ Public Class POSDownloadTests
                 PressKey(form, Keys.F9)
                 Assert.Equal({"設定を保存しました。"}, answers.Messages)
             End Using
-            Program.GetType("AIOrder.My.MySettings").GetMethod("Save").Invoke(Program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing), Nothing)
-            Program.GetType("AIOrder.My.MySettings").GetMethod("Reload").Invoke(Program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing), Nothing)
+            Settings(Program).Save()
+            Settings(Program).Reload()
             Assert.Equal("127.0.0.1:2222", Setting(Program, "FTPServer"))
             Assert.Equal("DATAyymmdd*.txt", Setting(Program, "FileName"))
 

@@ -31,15 +31,17 @@ Public Module Screens
         Application.DoEvents()
     End Sub
 
-    ''' <summary>The program's My.Settings, read or written by name.</summary>
+    ''' <summary>The program's My.Settings, and one of them read or written by name.</summary>
+    Public Function Settings(program As Assembly) As Configuration.ApplicationSettingsBase
+        Return program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
+    End Function
+
     Public Function Setting(program As Assembly, name As String) As Object
-        Dim settings As Object = program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        Return settings.GetType().GetProperty(name).GetValue(settings)
+        Return Settings(program)(name)
     End Function
 
     Public Sub SetSetting(program As Assembly, name As String, value As Object)
-        Dim settings As Object = program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        settings.GetType().GetProperty(name).SetValue(settings, value)
+        Settings(program)(name) = value
     End Sub
 
     ''' <summary>
