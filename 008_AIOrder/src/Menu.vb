@@ -196,6 +196,7 @@ Public Class Menu
                         ' WaitForExit blocks the UI thread, so the menu stays hidden until the
                         ' started program exits. If Start throws, the Catch shows the form again.
                         Hide()
+                        Application.DoEvents()
                         Process.Start(psi).WaitForExit()
                         Show()
                     ElseIf Not _menus(i).SubMenu = String.Empty Then
@@ -209,6 +210,7 @@ Public Class Menu
                                 ' 天気予報設定
                                 Dim ws As New WeatherSettings()
                                 ws.ShowDialog()
+                                ws.Dispose()
                         End Select
                     End If
                 End If
@@ -235,6 +237,7 @@ Public Class Menu
                 ' "se" is not "main", so the admin menu gets a back button in slot 12.
                 LoadMenuXml("se")
             End If
+            ipw.Dispose()
         Catch ex As Exception
             ' エラー表示
             Util.ShowCriticalMessage(ex)

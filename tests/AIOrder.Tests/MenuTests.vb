@@ -58,14 +58,16 @@ Public Class MenuTests
 
     <Fact>
     Public Sub AButtonStartsItsProgramWithItsArgumentsWhileTheMenuHides()
-        File.WriteAllText("AO1011B.exe", "#!/bin/sh" & vbLf & "echo ""$@"" > started.txt" & vbLf)
+        ' the started program notes its arguments and the windows on the screen
+        File.WriteAllText("AO1011B.exe", "#!/bin/sh" & vbLf & "echo ""$@"" > started.txt" & vbLf & "xdotool search --maxdepth 1 --onlyvisible --name . > screen.txt" & vbLf)
         Process.Start("chmod", "+x AO1011B.exe").WaitForExit()
         Using menu As AIOrder.Menu = StartMenu()
-            Dim shown As New List(Of String)
-            AddHandler menu.VisibleChanged, Sub() shown.Add(menu.Visible & ":" & File.Exists("started.txt"))
+            Dim onScreen As String() = RunningProgram.OnScreen()
+            Assert.NotEmpty(onScreen)
             Button(menu, 2).PerformClick()
-            Assert.Equal({"False:False", "True:True"}, shown)
             Assert.Equal("ai", File.ReadAllText("started.txt").Trim())
+            Assert.Empty(File.ReadAllLines("screen.txt").Intersect(onScreen))
+            Assert.True(menu.Visible)
 
             Using answers As New DialogAnswers
                 Button(menu, 3).PerformClick()
@@ -76,11 +78,46 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub TheAreaSetInTheAdminMenuAndTheTimeOfTheLastFetchAreKeptAcrossStarts()
+        File.WriteAllLines("forecasts.csv", {"130010,2026-12-01,1,10.5,2,20261201060000"})
+        Dim home As String = Path.GetFullPath("home")
+        Using menu As New RunningProgram(home, "Menu.exe")
+            For Each password As String In {"wrong", "aio"}
+                menu.Click(400, 29, 2)
+                menu.Type(password)
+                menu.Keys("Return")
+                If password = "wrong" Then menu.Keys("Return")
+            Next
+            menu.Click(688, 105)
+            menu.Type("130010")
+            menu.Keys("Return")
+            Assert.Equal(0, menu.Close())
+        End Using
+        Using weather As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" 8931 forecasts.csv", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WeatherService.exe"))) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            weather.StandardOutput.ReadLine()
+            Try
+                For Each weatherNo As Integer In {1, 5}
+                    Using menu As New RunningProgram(home, "Menu.exe")
+                        Assert.Equal(0, menu.Close())
+                    End Using
+                    Assert.Equal({"2026-12-01|" & weatherNo & "|10.5|2"}, Rows("select * from t_weather"))
+                    ' changed after the fetch: the next start asks only for newer forecasts
+                    DBUtil.ExecuteNonQuery("update t_weather set weather_no = 5")
+                Next
+            Finally
+                weather.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheRightPasswordOpensTheAdminMenuAndBackReturns()
         Using menu As AIOrder.Menu = StartMenu()
             Dim title As Label = CType(GetPrivate(menu, "lblMenuTitle"), Label)
+            Dim dialogs As New List(Of Form)
             For Each password As String In {"wrong", Nothing}
                 Using New DialogAnswers(Sub(dialog)
+                                            dialogs.Add(dialog)
                                             If password Is Nothing Then
                                                 CType(GetPrivate(dialog, "btnCancel"), Button).PerformClick()
                                             Else
@@ -92,6 +129,7 @@ Public Class MenuTests
                 End Using
                 Assert.Equal("AI 発注システム", title.Text)
             Next
+            Assert.All(dialogs, Sub(dialog) Assert.True(dialog.IsDisposed))
 
             Using New DialogAnswers(Sub(dialog)
                                         CType(GetPrivate(dialog, "txtPassword"), TextBox).Text = "aio"
@@ -127,7 +165,9 @@ Public Class MenuTests
                 DBUtil.ExecuteNonQuery("insert into t_weather values ('2026-12-01', 5, 0, 0)")
 
                 Using menu As AIOrder.Menu = StartMenu()
+                    Dim settings As Form = Nothing
                     Using answers As New DialogAnswers(Sub(dialog)
+                                                           settings = dialog
                                                            Assert.IsType(Of AIOrder.WeatherSettings)(dialog)
                                                            CType(GetPrivate(dialog, "txtWeatherAreaID"), TextBox).Text = "130010"
                                                            CType(GetPrivate(dialog, "btnOK"), Button).PerformClick()
@@ -135,6 +175,7 @@ Public Class MenuTests
                         CallPrivate(menu, "LoadMenuXml", "se")
                         Button(menu, 3).PerformClick()
                     End Using
+                    Assert.True(settings.IsDisposed)
                 End Using
                 Assert.Equal("130010", Setting(MenuProgram, "WeatherAreaID"))
 

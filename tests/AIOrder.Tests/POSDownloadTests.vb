@@ -26,20 +26,41 @@ Public Class POSDownloadTests
     End Sub
 
     <Fact>
-    Public Sub F9KeepsTheSettingsTypedAndReferChoosesTheFolder()
+    Public Sub SettingsKeptWithF9AndF12AreThoseOfEveryLaterExec()
+        Dim yesterday As String = Today.AddDays(-1).ToString("yyMMdd")
+        Serve("DATA" & yesterday & ".txt", "POS" & yesterday & ".csv")
+        Dim home As String = Path.GetFullPath("home")
+        Using program As New RunningProgram(home, "AO9902B.exe")
+            For Each field As Tuple(Of Integer, String) In {Tuple.Create(231, "/" & _remote), Tuple.Create(272, "DATAyymmdd*.txt"), Tuple.Create(344, Path.GetFullPath("in"))}
+                program.Click(400, field.Item1)
+                program.Keys("Home shift+End")
+                program.Type(field.Item2)
+            Next
+            program.Keys("F9")
+            program.Keys("Return")
+            program.Click(765, 403)
+            Assert.Equal(0, program.WaitForExit())
+        End Using
+        For Each run As Integer In {1, 2}
+            Using exec As New RunningProgram(home, "AO9902B.exe", "EXEC", window:=False)
+                exec.WaitForExit()
+            End Using
+            Assert.Equal({"DATA" & yesterday & ".txt"}, Directory.GetFiles("in").Select(Function(f) Path.GetFileName(f)))
+            File.Delete(Path.Combine("in", "DATA" & yesterday & ".txt"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub F9TellsTheSettingsAreKeptAndReferChoosesTheFolder()
         Using form As New AIOrder.AO9902B
             form.Show()
             Application.DoEvents()
             Assert.Equal("POSyymmdd*.csv", Ctl(Of TextBox)(form, "txtFileName").Text)
-            Ctl(Of TextBox)(form, "txtFTPServer").Text = "127.0.0.1:2222"
             Ctl(Of TextBox)(form, "txtFileName").Text = "DATAyymmdd*.txt"
             Using answers As New DialogAnswers
                 PressKey(form, Keys.F9)
                 Assert.Equal({"設定を保存しました。"}, answers.Messages)
             End Using
-            Settings(Program).Save()
-            Settings(Program).Reload()
-            Assert.Equal("127.0.0.1:2222", Setting(Program, "FTPServer"))
             Assert.Equal("DATAyymmdd*.txt", Setting(Program, "FileName"))
 
             Using New DialogAnswers(Sub(dialog) CType(dialog.AcceptButton, Button).PerformClick())
