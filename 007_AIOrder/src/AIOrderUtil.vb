@@ -555,7 +555,7 @@ Public Class AIOrderUtil
                     srcRow("arrive_sum") += setItemRow("arrive_sum")
                     srcRow("sell_sum") += setItemRow("sell_sum")
                     srcRow("period_total") += setItemRow("period_total")
-                    srcRow("period_avg") = setItemRow("period_total") / 14
+                    srcRow("period_avg") = srcRow("period_total") / 14
                     ' A day that was empty for the item takes the set value, which may itself be
                     ' empty. An existing day only grows when the set has a value. A day stays
                     ' empty, and so is not counted as a selling day, only when both are empty.
@@ -672,12 +672,12 @@ Public Class AIOrderUtil
         "i.shelf_max_quantity, " +
         "ifnull(i.require_stock, cast(kn4.value6 as real)) require_stock, " +
         "i.quantity_in_box, " +
-        "ifnull(i.upper_cut_days, ifnull(cast(kn5.value9 as int), ifnull(cast(kn4.value9 as int), 1))) upper_cut_days, " +
-        "ifnull(cast(kn5.value10 as real), ifnull(cast(kn4.value10 as real), 1)) sales_order_point, " +
+        "cast(ifnull(i.upper_cut_days, ifnull(cast(kn5.value9 as int), ifnull(cast(kn4.value9 as int), 1))) as text) upper_cut_days, " +
+        "ifnull(cast(kn5.value10 as real), ifnull(cast(kn4.value10 as real), 1.0)) sales_order_point, " +
         "s.quantity prev_stock_quantity, " +
         "strftime('%Y/%m/%d', s.insert_datetime) stock_date, " +
         "ifnull((select sum(quantity) from t_haiki where jan_code = substr('000000000000'||i.jan_code,-13,13) and insert_date >= ifnull(strftime('%Y%m%d', s.insert_datetime), {20}) and insert_date < {16}), 0) haiki_sum, " +
-        "ifnull((select sum(quantity) from t_transfer where jan_code = substr('000000000000'||i.jan_code,-13,13) and transfer_datetime >= ifnull(strftime('%Y%m%d', s.insert_datetime), {21}) and transfer_datetime < {15}), 0) transfer_sum, " +
+        "ifnull((select sum(quantity) from t_transfer where jan_code = substr('000000000000'||i.jan_code,-13,13) and transfer_datetime >= ifnull(strftime('%Y-%m-%d', s.insert_datetime), {21}) and transfer_datetime < {15}), 0) transfer_sum, " +
         "ifnull((select sum(ifnull(i.quantity_per_order_unit, 1) * order_quantity) from t_order_history where jan_code = substr('000000000000'||i.jan_code,-13,13) and arrive_plan_date >= ifnull(strftime('%Y%m%d', s.insert_datetime), {20}) and arrive_plan_date <= {14}), 0) arrive_sum, " +
         "ifnull((select sum(quantity) from t_sell where jan_code = i.jan_code and strftime('%Y%m%d', sell_date) >= ifnull(strftime('%Y%m%d', s.insert_datetime), {20}) and sell_date <= {13}), 0) sell_sum, " +
         "ifnull(i.require_stock, cast(kn4.value6 as real)) require_stock, " +
@@ -755,7 +755,7 @@ Public Class AIOrderUtil
         CreateSetItemSQL = String.Format("select i.jan_code, " +
         "i.eos_code, " +
         "ifnull((select sum(quantity * ist.quantity) from t_haiki where jan_code = substr('000000000000'||i2.jan_code,-13,13) and insert_date >= ifnull(strftime('%Y%m%d', s.insert_datetime), {20}) and insert_date < {16}), 0) haiki_sum, " +
-        "ifnull((select sum(quantity * ist.quantity) from t_transfer where jan_code = substr('000000000000'||i2.jan_code,-13,13) and transfer_datetime >= ifnull(strftime('%Y%m%d', s.insert_datetime), {21}) and transfer_datetime < {15}), 0) transfer_sum, " +
+        "ifnull((select sum(quantity * ist.quantity) from t_transfer where jan_code = substr('000000000000'||i2.jan_code,-13,13) and transfer_datetime >= ifnull(strftime('%Y-%m-%d', s.insert_datetime), {21}) and transfer_datetime < {15}), 0) transfer_sum, " +
         "ifnull((select sum(ifnull(i.quantity_per_order_unit, 1) * order_quantity * ist.order_quantity) from t_order_history where jan_code = substr('000000000000'||i2.jan_code,-13,13) and arrive_plan_date >= ifnull(strftime('%Y%m%d', s.insert_datetime), {20}) and arrive_plan_date <= {14}), 0) arrive_sum, " +
         "ifnull((select sum(quantity * ist.quantity) from t_sell where jan_code = i2.jan_code and strftime('%Y%m%d', sell_date) >= ifnull(strftime('%Y%m%d', s.insert_datetime), {20}) and sell_date <= {13}), 0) sell_sum, " +
         "ifnull((select sum(quantity * ist.quantity) from t_sell where jan_code = i2.jan_code and sell_date >= {0} and sell_date <= {13}), 0) period_total, " +

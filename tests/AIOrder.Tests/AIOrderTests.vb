@@ -106,10 +106,13 @@ Public Class CalcAIOrderRuleTests
         ' counted 5 yesterday morning, 4 sold since: 1 left, 4 a day on average
         Change(String.Format("update m_item set ai_data_kbn = '1'; insert into t_stock values ('{0}', '9001', 5, '{1:yyyy-MM-dd} 00:00:00')", Item, Today.AddDays(-1)))
         Assert.Equal("3", Calculate())
+        ' 1 moved to another shop after the count
+        Change(String.Format("insert into t_transfer values ('{0}', 1, '{1:yyyy-MM-dd} 12:00:00')", Item, Today.AddDays(-1)))
+        Assert.Equal("4", Calculate())
         Change("update m_item set require_stock = 3")
-        Assert.Equal("11", Calculate())
+        Assert.Equal("12", Calculate())
         Change("update m_item set shelf_max_quantity = 20")
-        Assert.Equal("19", Calculate())
+        Assert.Equal("20", Calculate())
         Change(String.Format("update t_stock set quantity = 30"))
         Assert.Equal("", Calculate())
     End Sub
@@ -124,12 +127,28 @@ Public Class CalcAIOrderRuleTests
     End Sub
 
     <Fact>
+    Public Sub SettingsKeepTheirFormWhenTheFirstItemListedTakesTheDefaults()
+        Change("insert into m_item (rowid, jan_code, eos_code, item_name, bumon_code, interval_type, interval_value) values (0, '4800000000001', '8001', '既定品', '010', 1, 1)")
+        ' the greatest day cut on today's weekday alone, written with a leading zero (but on Sundays)
+        Dim cutDays As Char() = "0000000".ToCharArray()
+        cutDays(Today.DayOfWeek) = "1"c
+        Change(String.Format("update m_item set ai_data_kbn = '1', require_stock = 3, upper_cut_days = '{3}' where jan_code = '{0}'; insert into t_stock values ('{0}', '9001', 5, '{1:yyyy-MM-dd} 00:00:00');" &
+                             "update t_sell set quantity = 32 where sell_date = '{2:yyyy-MM-dd}'", Item, Today.AddDays(-1), Today.AddDays(-2), New String(cutDays)))
+        Assert.Equal("11", Calculate())
+        ' the class's order point 2.5 with 6 to an order unit: ordered once 6 x 0.5 are sold since the last order
+        Change(String.Format("update m_item set ai_data_kbn = null, require_stock = null, upper_cut_days = null, class_code = 'C1', quantity_per_order_unit = 6 where jan_code = '{0}';" &
+                             "insert into m_kbn_name (kbn_code, name_code, name, value2, value10) values ('005', '001', '果物', 'C1', '2.5')", Item))
+        OrderedDaysAgo(1)
+        Assert.Equal("1", Calculate())
+    End Sub
+
+    <Fact>
     Public Sub SetItemSalesCountForTheirComponentsAndStockBeforeTheStartIsIgnored()
         Change("insert into m_item (jan_code, eos_code, item_name, bumon_code, interval_type, interval_value) values ('4900000000099', '9099', 'セット', '010', 1, 1);" &
                "insert into m_item_set values ('4900000000099', '9099', '" & Item & "', '9001', 2, 1);" &
                "insert into t_sell values ('4900000000099', date('now', 'localtime', '-1 day'), 3, 0)")
         Calculate()
-        Assert.Equal({"62"}, Rows("select period_total from t_ai_order"))
+        Assert.Equal({"62|4.429"}, Rows("select period_total, round(period_avg, 3) from t_ai_order"))
 
         Change(String.Format("insert into t_stock values ('{0}', '9001', 5, '{1:yyyy-MM-dd} 00:00:00')", Item, Today.AddDays(-1)))
         Calculate()
