@@ -93,9 +93,10 @@ Public Class AO1022B
                 Case Keys.F3
                     ' The new-row placeholder cannot be removed. Removed rows are written to the
                     ' database only when F9 saves.
-                    For Each target As DataGridViewRow In dgvNameValueList.SelectedRows
+                    For Each target As DataGridViewRow In dgvNameValueList.SelectedRows.Cast(Of DataGridViewRow).ToList()
                         If target.IsNewRow = False Then
-                            dgvNameValueList.Rows.Remove(target)
+                            dgvNameValueList.CurrentCell = Nothing
+                            CType(target.DataBoundItem, DataRowView).Delete()
                         End If
                     Next
                 Case Keys.F9

@@ -71,7 +71,6 @@ Public Class DataGridViewRadioButtonCell
     Private Const RADIO_SIZE As Integer = 16
 
     Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, ByVal elementState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, ByVal advancedBorderStyle As DataGridViewAdvancedBorderStyle, ByVal paintParts As DataGridViewPaintParts)
-        MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
 
         If (paintParts And DataGridViewPaintParts.Background) = DataGridViewPaintParts.Background Then
             ' Draw the cell background, if specified.

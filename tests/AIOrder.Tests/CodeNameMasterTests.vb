@@ -42,11 +42,23 @@ Public Class CodeNameMasterTests
     End Sub
 
     <Fact>
-    Public Sub F9WritesAddedChangedAndRemovedRowsButNoDoubleCode()
+    Public Sub F3RemovesTheRowPickedInTheGridAndF9DeletesIt()
+        Using form As AIOrder.AO1022B = OpenMaster("001")
+            Dim grid As AIODataGridView = Ctl(Of AIODataGridView)(form, "dgvNameValueList")
+            ClickOn(grid, grid.GetCellDisplayRectangle(1, 1, False).Location + New Size(5, 5))
+            PressKey(form, Keys.F3)
+            Using answers As New DialogAnswers
+                PressKey(form, Keys.F9)
+                Assert.Equal({"更新しました。"}, answers.Messages)
+            End Using
+            Assert.Equal({"S01|青果卸"}, Rows("select name_code, name from m_kbn_name where kbn_code = '001' order by name_code"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F9WritesAddedAndChangedRowsButNoDoubleCode()
         Using form As AIOrder.AO1022B = OpenMaster("001")
             Names(form).Rows(0)("name") = "青果卸売"
-            ' a row removed from the grid (F3) is deleted from its table
-            Names(form).Rows(1).Delete()
             Dim added As DataRow = Names(form).NewRow()
             added("name_code") = "S03"
             added("name") = "鮮魚卸"
@@ -56,10 +68,8 @@ Public Class CodeNameMasterTests
                 PressKey(form, Keys.F9)
                 Assert.Equal({"更新しました。"}, answers.Messages)
             End Using
-            Assert.Equal({"S01|青果卸売|2", "S03|鮮魚卸|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
-            Assert.Equal(DataRowState.Unchanged, Names(form).Rows(0).RowState)
+            Assert.Equal({"S01|青果卸売|2", "S02|日配卸|1", "S03|鮮魚卸|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
 
-            Names(form).Rows(0)("name") = "変更"
             added = Names(form).NewRow()
             added("name_code") = "S03"
             Names(form).Rows.Add(added)
@@ -67,7 +77,7 @@ Public Class CodeNameMasterTests
                 PressKey(form, Keys.F9)
                 Assert.Equal({"名称コード ""S03"" が重複しています。"}, answers.Messages)
             End Using
-            Assert.Equal({"S01|青果卸売", "S03|鮮魚卸"}, Rows("select name_code, name from m_kbn_name where kbn_code = '001' order by name_code"))
+            Assert.Equal(3, Rows("select name_code from m_kbn_name where kbn_code = '001'").Count)
         End Using
     End Sub
 

@@ -87,3 +87,28 @@ Public Class UtilTests
         Assert.Equal(String.Empty, Util.CheckDigitM10W1("12345678901"))
     End Sub
 End Class
+
+Public Class RadioButtonColumnTests
+
+    <Fact>
+    Public Sub AClickOnScreenPicksOneCellOfItsGroupInTheRow()
+        Dim table As New DataTable
+        table.Columns.Add("hand", GetType(Boolean))
+        table.Columns.Add("ai", GetType(Boolean))
+        table.Rows.Add(True, False)
+        table.Rows.Add(True, False)
+        Using form As New Form With {.Size = New Size(400, 200)}
+            Dim grid As New DataGridView With {.Dock = DockStyle.Fill, .AutoGenerateColumns = False, .AllowUserToAddRows = False}
+            For Each name As String In {"hand", "ai"}
+                grid.Columns.Add(New DataGridViewRadioButtonColumn With {.Name = name, .DataPropertyName = name, .GroupName = "order"})
+            Next
+            form.Controls.Add(grid)
+            grid.DataSource = table
+            form.Show()
+            Application.DoEvents()
+            ClickOn(grid, grid.GetCellDisplayRectangle(1, 1, False).Location + New Size(8, 8))
+            grid.EndEdit()
+            Assert.Equal({"True|False", "False|True"}, table.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        End Using
+    End Sub
+End Class

@@ -31,6 +31,19 @@ Public Module Screens
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Clicks a point of a control on the screen, as the mouse does.</summary>
+    Public Sub ClickOn(control As Control, point As Point)
+        Dim onScreen As Point = control.PointToScreen(point)
+        RunningProgram.Xdotool(String.Format("mousemove {0} {1} click 1", onScreen.X, onScreen.Y))
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types text or presses keys on the screen (xdotool's type or key), as the keyboard does.</summary>
+    Public Sub OnKeyboard(command As String, keys As String)
+        RunningProgram.Xdotool(String.Format("{0} --delay 100 ""{1}""", command, keys))
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The program's My.Settings, and one of them read or written by name.</summary>
     Public Function Settings(program As Assembly) As Configuration.ApplicationSettingsBase
         Return program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
