@@ -236,6 +236,7 @@ Public Class AO1011B
         Dim ret As DialogResult = form.ShowDialog()
         If ret = DialogResult.OK Then
             txtSellerCode.Text = form.CustomerCd
+            txtSellerCode_Validated(txtSellerCode, EventArgs.Empty)
         End If
     End Sub
 

@@ -841,9 +841,10 @@ Public Class AO1011T
         Dim wdays() As String = {"日", "月", "火", "水", "木", "金", "土"}
 
         For i As Integer = 0 To 6
-            ' Headers.Item(1) is the date tier of each past-week column. Tier 2 weather and tier 4
-            ' memos follow _prevBaseDate through the paint handler and the memo key.
+            ' Headers.Item(1) is the date tier of each past-week column and Headers.Item(4) its
+            ' memo; tier 2 weather follows _prevBaseDate through the paint handler.
             psgOrderList.HeaderColumns.Item(i + 1).Headers.Item(1).Text = String.Format("{0} ({1})", _prevBaseDate.AddDays(i).ToString("M/dd"), wdays(_orderDate.AddDays(i).DayOfWeek))
+            psgOrderList.HeaderColumns.Item(i + 1).Headers.Item(4).DisplayKey = _prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")
         Next
 
         Dim tmp As DataTable = DBUtil.ExecuteQuery(CreateTableDataSQL)
@@ -1017,7 +1018,7 @@ Public Class AO1011T
             ' days ago, the item is skipped.
             If dr("interval_type") = 1 Then
                 If dr("last_order_date") IsNot DBNull.Value Then
-                    Dim lastOrder_date As Date = Date.ParseExact(dr("last_order_date"), "yyyyMMdd", Nothing)
+                    Dim lastOrder_date As Date = Date.ParseExact(dr("last_order_date"), "yyyy-MM-dd", Nothing)
                     If _orderDate.Subtract(lastOrder_date).TotalDays < dr("interval_value") Then
                         loop_end = False
                     End If
@@ -1041,7 +1042,7 @@ Public Class AO1011T
             Dim chk_days As Integer = 1
             If dr("interval_type") = 1 Then
                 If dr("last_order_date") IsNot DBNull.Value Then
-                    Dim lastOrder_date As Date = Date.ParseExact(dr("last_order_date"), "yyyyMMdd", Nothing)
+                    Dim lastOrder_date As Date = Date.ParseExact(dr("last_order_date"), "yyyy-MM-dd", Nothing)
                     ' For example, a last order 2 days ago with interval 5 gives 5 - 2 = 3 days.
                     chk_days = lastOrder_date.AddDays(dr("interval_value")).Subtract(_orderDate).TotalDays
                 End If
@@ -1141,8 +1142,8 @@ Public Class AO1011T
 
         Dim cnt2 As Integer = _arriveDate.Subtract(_orderDate).Days
         col2 = col + cnt2
-        If col2 <= 14 Then
-            If calculated_quantity <= 0 Then
+        If col2 <= 21 Then
+            If calculated_quantity > 0 Then
                 dr("arrive_quantity" & col2) = calculated_quantity * quantityPerOrderUnit
                 psgOrderList.ChangeData()
             Else
@@ -1372,7 +1373,7 @@ Public Class AO1011T
         ' Unsaved edits are discarded. The base date is reset before the reload because the query
         ' reads it.
         If MsgBox("現在の入力内容を取り消します。" + vbCrLf + "よろしいですか?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "AI 発注システム") = MsgBoxResult.Yes Then
-            _prevBaseDate = _orderDate.AddDays(-7)
+            ChangePrevBaseDate(_orderDate.AddDays(-7))
             LoadTableData()
         End If
     End Sub

@@ -390,7 +390,7 @@ Public Class AO1011T2
                 Dim imove As Boolean
                 Dim k As String
                 Dim c As String
-                If row.Item("stock_quantity").Equals(row.Item("stock_quantity_db")) AndAlso row.Item("require_stock").Equals(row.Item("require_stock_db")) AndAlso row.item("manual_order_quantity") Is DBNull.Value Then
+                If row.Item("stock_quantity").Equals(row.Item("stock_quantity_db")) AndAlso row.Item("require_stock").Equals(row.Item("require_stock_db")) AndAlso row.item("manual_order_quantity").Equals(row.item("manual_order_quantity_db")) Then
                     ' 注文数、要求在庫日数、手動発注数が変わっていない場合、発注データを更新する必要なし
                 Else
                     If row.item("ai_order_quantity") Is DBNull.Value AndAlso row.item("manual_order_quantity") Is DBNull.Value Then
@@ -509,7 +509,7 @@ Public Class AO1011T2
 
     Private Sub CancelInput()
         If MsgBox("現在の入力内容を取り消します。" & vbCrLf & "よろしいですか?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "AI 発注システム") = MsgBoxResult.Yes Then
-            _prevBaseDate = _orderDate.AddDays(-14)
+            ChangePrevBaseDate(_orderDate.AddDays(-14))
             LoadTableData()
         End If
     End Sub
@@ -547,6 +547,7 @@ aio.arrive_planned,
 aio.today_arrive_planned,
 aio.ai_order_quantity,
 o.order_quantity manual_order_quantity,
+o.order_quantity manual_order_quantity_db,
 ifnull(i.ai_data_kbn, ifnull(cast(kn5.value7 as int), cast(kn4.value7 as int))) ai_data_kbn,
 ifnull(i.loss_ratio, cast(kn4.value8 as int)) loss_ratio,
 null weather_ratio,
@@ -586,7 +587,7 @@ left join m_kbn_name kn4 on kn4.kbn_code = {DBUtil.Q("004")} and kn4.name_code =
 left join m_kbn_name kn12 on kn12.kbn_code = {DBUtil.Q("001")} and kn12.name_code = kn4.value2
 left join m_kbn_name kn5 on kn5.kbn_code = {DBUtil.Q("005")} and kn5.value2 = i.class_code
 left join m_kbn_name kn13 on kn13.kbn_code = {DBUtil.Q("001")} and kn13.name_code = kn5.value2
-left join t_stock s on s.jan_code = i.jan_code and strftime('%Y%m%d', s.insert_datetime) >= {DBUtil.Q(_operationStart)}
+left join t_stock s on s.jan_code = i.jan_code and strftime('%Y%m%d', s.insert_datetime) >= {DBUtil.Q(_operationStart.ToString("yyyyMMdd"))}
 where i.bumon_code = {DBUtil.Q(_bumonCode)}
 and i.jan_code not in (select jan_code from m_item_set)
 and (s.quantity is not null or ifnull(i.ai_data_kbn, ifnull(cast(kn5.value7 as int), cast(kn4.value7 as int))) is null)

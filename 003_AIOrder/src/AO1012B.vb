@@ -109,6 +109,7 @@ Public Class AO1012B
             Exit Sub
         End If
         txtSellerCode.Text = frm.CustomerCd
+        txtSellerCode_Validated(txtSellerCode, EventArgs.Empty)
     End Sub
 #End Region
 

@@ -31,6 +31,8 @@ Public Class OrderEntryTests
                 Ctl(Of Button)(form, "btnSearchSeller").PerformClick()
             End Using
             Assert.Equal("S02", seller.Text)
+            Assert.Equal("日配卸", Ctl(Of Label)(form, "lblSellerName").Text)
+            Assert.Equal(Today.AddDays(1), Ctl(Of DateTimePicker)(form, "dtpArriveDate").Value.Date)
 
             Ctl(Of DateTimePicker)(form, "dtpOrderDate").Value = Today.AddDays(1)
             Assert.Equal("棚替え", Ctl(Of TextBox)(form, "txtMemo").Text)
@@ -194,6 +196,30 @@ Public Class OrderGridTests
             Assert.False(form.Visible)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub F8AfterAnOrderFillsOrderAndArrivalAndF11ShowsTheDefaultWeekAgain()
+        DBUtil.ExecuteNonQuery(String.Format("insert into t_order values ('{0}', '1001', '{1:yyyy-MM-dd}', '{1:yyyy-MM-dd}', '0', 1); insert into t_memo values ('{2:yyyy-MM-dd}', '古い週')", Apple, Today.AddDays(-3), Today.AddDays(-14)))
+        Using form As AIOrder.AO1011T = OpenGrid()
+            Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
+            Dim data As DataTable = GetPrivate(form, "_tableData")
+            Dim src As Integer = AppleRow(form)
+            Using New DialogAnswers(Sub(dialog)
+                                        CType(dialog, AO9002C).Value = Today.AddDays(-14)
+                                        Ctl(Of Button)(dialog, "btnOK").PerformClick()
+                                    End Sub)
+                PressKey(form, Keys.F7)
+            End Using
+            Assert.Equal(Today.AddDays(-14).ToString("yyyy-MM-dd"), grid.HeaderColumns(1).Headers(4).DisplayKey)
+            Using New DialogAnswers With {.AnswerYes = True}
+                PressKey(form, Keys.F8)
+                Assert.Equal(CInt(data.Rows(src)("order_quantity15")) * 6, CInt(data.Rows(src)("arrive_quantity17")))
+                PressKey(form, Keys.F11)
+            End Using
+            Assert.Equal(Today.AddDays(-7).ToString("M/dd"), grid.HeaderColumns(1).Headers(1).Text.Substring(0, 5).Trim())
+            Assert.Equal(Today.AddDays(-7).ToString("yyyy-MM-dd"), grid.HeaderColumns(1).Headers(4).DisplayKey)
+        End Using
+    End Sub
 End Class
 
 Public Class AIOrderGridTests
@@ -248,8 +274,27 @@ Public Class AIOrderGridTests
                 PressKey(form, Keys.F11)
             End Using
             Assert.Equal(4L, AppleItem(form)("manual_order_quantity"))
+
+            ' the manual quantity cleared and saved leaves the AI quantity alone
+            Dim ai As Object = AppleItem(form)("ai_order_quantity")
+            Using New DialogAnswers With {.AnswerYes = True}
+                PressKey(form, Keys.F10)
+                PressKey(form, Keys.F9)
+            End Using
+            Assert.Equal(If(IsDBNull(ai), {}, {CStr(ai)}), Rows("select order_quantity from t_order"))
             PressKey(form, Keys.F12)
             Assert.False(form.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AStocktakeBeforeTheStartDateIsNotTheItemsStock()
+        File.WriteAllText("opstart.txt", Today.AddDays(-2).ToString("yyyyMMdd"))
+        DBUtil.ExecuteNonQuery("update m_item set ai_data_kbn = '1'")
+        Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
+            form.Show()
+            Application.DoEvents()
+            Assert.Equal(0, Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList").DataSource.Count)
         End Using
     End Sub
 End Class
