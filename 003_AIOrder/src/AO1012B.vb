@@ -74,7 +74,7 @@ Public Class AO1012B
     Private Sub pd_PrintPage(sender As Object,
         e As PrintPageEventArgs)
 
-        _pc.DrawPage(e.Graphics, _printingPage, 1.0F)
+        PrintPreview.PrintPage(_pc, e, _printingPage)
         ' Pages are 1-based and printing stops after MaxPage. Otherwise the counter advances for
         ' the next PrintPage call.
         If _printingPage = _pc.MaxPage Then

@@ -49,8 +49,10 @@ Public Class PrintPreview
         ' picture. Until then the zoom is 0.
         ddlMagnification.SelectedIndex = 6
         If _pc.MaxPage = 0 Then
+            ' Mono shows and paints the form, closed only once it runs: nothing is drawn meanwhile
+            picPreview.Visible = False
             MsgBox("印刷できるデータがありません。", MsgBoxStyle.Exclamation, "AI 発注システム")
-            Me.Close()
+            BeginInvoke(New MethodInvoker(AddressOf Close))
         End If
         txtPage.Text = "1"
         ChangePage(1)
@@ -83,7 +85,7 @@ Public Class PrintPreview
             Case 10
                 _magnification = 0.1
             Case 11
-                _magnification = 0 '自動
+                _magnification = Math.Min(pnlPreview.ClientSize.Width / 827, pnlPreview.ClientSize.Height / 1169) '自動
         End Select
         ' The page is 827 x 1169 at 100%. At 200% it becomes 1654 x 2338, and the panel scrolls to
         ' show it.
@@ -181,12 +183,27 @@ Public Class PrintPreview
     ''' zoom the preview is set to.
     ''' </summary>
     Private Sub pd_PrintPage(sender As Object, e As Drawing.Printing.PrintPageEventArgs)
-        _pc.DrawPage(e.Graphics, _printingPage, 1)
+        PrintPage(_pc, e, _printingPage)
         If _printingPage = _pc.MaxPage Then
             e.HasMorePages = False
         Else
             e.HasMorePages = True
             _printingPage += 1
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Prints a page as the preview shows it: drawn at the printer's resolution into a bitmap that
+    ''' goes onto the page, since Mono's printer Graphics misplaces and drops text drawn on it.
+    ''' </summary>
+    Public Shared Sub PrintPage(core As PrintCoreBase, e As Drawing.Printing.PrintPageEventArgs, page As Integer)
+        Dim scale As Single = e.PageSettings.PrinterResolution.X / 100.0F
+        Using bmp As New Bitmap(CInt(827 * scale), CInt(1169 * scale))
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                core.DrawPage(g, page, scale)
+            End Using
+            e.Graphics.DrawImage(bmp, 0, 0, 827, 1169)
+        End Using
     End Sub
 End Class

@@ -31,6 +31,19 @@ Public Class OrderSheetTests
         Return form
     End Function
 
+    ''' <summary>The lines of text and bars a page holds between x = 100 and 230 (1/100 inch): codes and item names.</summary>
+    Private Function Lines(page As Bitmap) As Integer
+        Dim count As Integer = 0
+        Dim inked As Boolean = False
+        For y As Integer = 0 To page.Height - 1
+            Dim row As Integer = y
+            Dim dark As Boolean = Enumerable.Range(100, 130).Any(Function(x) page.GetPixel(x, row).GetBrightness() < 0.5)
+            If dark AndAlso Not inked Then count += 1
+            inked = dark
+        Next
+        Return count
+    End Function
+
     <Fact>
     Public Sub PagesHoldThirteenRowsThenEighteenInTheChosenOrder()
         Assert.Equal(0, Sheet().MaxPage)
@@ -64,6 +77,8 @@ Public Class OrderSheetTests
                 Ctl(Of Button)(form, "btnSearchSeller").PerformClick()
             End Using
             Assert.Equal("S02", Ctl(Of TextBox)(form, "txtSellerCode").Text)
+            Assert.Equal("日配卸", Ctl(Of Label)(form, "lblSellerName").Text)
+            Assert.Equal(Today.AddDays(1), Ctl(Of DateTimePicker)(form, "dtpArriveDate").Value.Date)
         End Using
     End Sub
 
@@ -80,6 +95,12 @@ Public Class OrderSheetTests
                                         Next
                                         Ctl(Of ToolStripComboBox)(preview, "ddlMagnification").SelectedIndex = 4
                                         pages.Add(Ctl(Of PictureBox)(preview, "picPreview").Width.ToString())
+                                        ' 自動調整 fits the page into the panel
+                                        Ctl(Of ToolStripComboBox)(preview, "ddlMagnification").SelectedIndex = 11
+                                        Dim panel As Panel = Ctl(Of Panel)(preview, "pnlPreview")
+                                        Dim picture As PictureBox = Ctl(Of PictureBox)(preview, "picPreview")
+                                        Assert.True(picture.Width > 0 AndAlso picture.Width <= panel.ClientSize.Width AndAlso picture.Height <= panel.ClientSize.Height)
+                                        Assert.True(picture.Width = panel.ClientSize.Width - 1 OrElse picture.Height >= panel.ClientSize.Height - 1)
                                         Ctl(Of ToolStripButton)(preview, "btnExit").PerformClick()
                                     End Sub)
                 PressKey(form, Keys.F10)
@@ -88,11 +109,22 @@ Public Class OrderSheetTests
             Assert.True(form.Visible)
 
             Ctl(Of TextBox)(form, "txtSellerCode").Text = "S02"
-            ' Mono keeps a dialog open that closes itself while loading: the person closes it
-            Using answers As New DialogAnswers(Sub(preview) preview.DialogResult = DialogResult.Cancel)
+            ' the empty preview closes itself after its message; one left open is closed here
+            Dim leftOpen As Boolean = False
+            Using answers As New DialogAnswers(Sub(preview)
+                                                   Dim wait As New Timer With {.Interval = 1000, .Enabled = True}
+                                                   AddHandler wait.Tick, Sub()
+                                                                             wait.Dispose()
+                                                                             If preview.IsDisposed OrElse Not preview.Visible Then Return
+                                                                             leftOpen = True
+                                                                             preview.Close()
+                                                                         End Sub
+                                               End Sub)
                 PressKey(form, Keys.F10)
                 Assert.Equal({"印刷できるデータがありません。"}, answers.Messages)
             End Using
+            Assert.False(leftOpen)
+            Assert.True(form.Visible)
         End Using
     End Sub
 
@@ -115,6 +147,15 @@ Public Class OrderSheetTests
             Threading.Thread.Sleep(1000)
             Dim info As Process = Process.Start(New ProcessStartInfo("pdfinfo", """" & printed & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Assert.Matches("Pages:\s+2\n", info.StandardOutput.ReadToEnd())
+            ' the printed first page holds the lines that the preview draws
+            Process.Start(New ProcessStartInfo("pdftoppm", String.Format("-r 100 -f 1 -l 1 -png ""{0}"" page", printed)) With {.UseShellExecute = False}).WaitForExit()
+            Using paper As New Bitmap(Directory.GetFiles(".", "page*.png").Single()), drawn As New Bitmap(827, 1169)
+                Using g As Graphics = Graphics.FromImage(drawn)
+                    g.Clear(Color.White)
+                    Sheet().DrawPage(g, 1, 1)
+                End Using
+                Assert.InRange(Lines(paper), Lines(drawn) - 3, Lines(drawn) + 3)
+            End Using
 
             Ctl(Of TextBox)(form, "txtSellerCode").Text = "S02"
             before = Directory.GetFiles(folder)
