@@ -288,6 +288,29 @@ Public Class AIOrderGridTests
     End Sub
 
     <Fact>
+    Public Sub F7ShowsTheSalesOfTheDaysInTheHeadersAndF11TheDefaultWeeks()
+        Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
+            form.Show()
+            Application.DoEvents()
+            Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
+            Using New DialogAnswers(Sub(dialog)
+                                        CType(dialog, AO9002C).Value = Today.AddDays(-15)
+                                        Ctl(Of Button)(dialog, "btnOK").PerformClick()
+                                    End Sub)
+                PressKey(form, Keys.F7)
+            End Using
+            Assert.StartsWith(Today.AddDays(-15).ToString("M/dd"), grid.HeaderColumns(13).Headers(0).Text)
+            ' the apple sold 10 + n mod 3 on each of the fourteen days n before today
+            Dim item As DataRow = AppleItem(form)
+            Assert.Equal(Enumerable.Range(1, 14).Select(Function(j) If(j = 1, "", CStr(10 + (16 - j) Mod 3))), Enumerable.Range(1, 14).Select(Function(j) DBUtil.NullToStr(item("sell_quantity" & j))))
+            Using New DialogAnswers With {.AnswerYes = True}
+                PressKey(form, Keys.F11)
+            End Using
+            Assert.StartsWith(Today.AddDays(-14).ToString("M/dd"), grid.HeaderColumns(13).Headers(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AStocktakeBeforeTheStartDateIsNotTheItemsStock()
         File.WriteAllText("opstart.txt", Today.AddDays(-2).ToString("yyyyMMdd"))
         DBUtil.ExecuteNonQuery("update m_item set ai_data_kbn = '1'")
