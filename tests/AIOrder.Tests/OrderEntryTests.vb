@@ -161,12 +161,7 @@ Public Class OrderGridTests
             Dim lastYear As Date = GetPrivate(form, "_prevBaseDate")
             Assert.Equal(Today.DayOfWeek, lastYear.DayOfWeek)
             Assert.InRange((Today.AddYears(-1) - lastYear).TotalDays, -6, 6)
-            Using New DialogAnswers(Sub(dialog)
-                                        CType(dialog, AO9002C).Value = Today.AddDays(-14)
-                                        Ctl(Of Button)(dialog, "btnOK").PerformClick()
-                                    End Sub)
-                PressKey(form, Keys.F7)
-            End Using
+            F7PicksTheDay(form, Today.AddDays(-14))
             Assert.Equal(Today.AddDays(-14).ToString("M/dd"), grid.HeaderColumns(1).Headers(1).Text.Substring(0, 5).Trim())
             Assert.Equal(12L, data.Rows(src)("sell_quantity8"))
 
@@ -204,12 +199,7 @@ Public Class OrderGridTests
             Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
             Dim data As DataTable = GetPrivate(form, "_tableData")
             Dim src As Integer = AppleRow(form)
-            Using New DialogAnswers(Sub(dialog)
-                                        CType(dialog, AO9002C).Value = Today.AddDays(-14)
-                                        Ctl(Of Button)(dialog, "btnOK").PerformClick()
-                                    End Sub)
-                PressKey(form, Keys.F7)
-            End Using
+            F7PicksTheDay(form, Today.AddDays(-14))
             Assert.Equal(Today.AddDays(-14).ToString("yyyy-MM-dd"), grid.HeaderColumns(1).Headers(4).DisplayKey)
             Using New DialogAnswers With {.AnswerYes = True}
                 PressKey(form, Keys.F8)
@@ -293,12 +283,7 @@ Public Class AIOrderGridTests
             form.Show()
             Application.DoEvents()
             Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
-            Using New DialogAnswers(Sub(dialog)
-                                        CType(dialog, AO9002C).Value = Today.AddDays(-15)
-                                        Ctl(Of Button)(dialog, "btnOK").PerformClick()
-                                    End Sub)
-                PressKey(form, Keys.F7)
-            End Using
+            F7PicksTheDay(form, Today.AddDays(-15))
             Assert.StartsWith(Today.AddDays(-15).ToString("M/dd"), grid.HeaderColumns(13).Headers(0).Text)
             ' the apple sold 10 + n mod 3 on each of the fourteen days n before today
             Dim item As DataRow = AppleItem(form)

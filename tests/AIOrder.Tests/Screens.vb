@@ -44,6 +44,16 @@ Public Module Screens
         Application.DoEvents()
     End Sub
 
+    ''' <summary>F7 on an order grid, and the day picked in its calendar.</summary>
+    Public Sub F7PicksTheDay(form As Form, day As Date)
+        Using New DialogAnswers(Sub(dialog)
+                                    CType(dialog, AO9002C).Value = day
+                                    Ctl(Of Button)(dialog, "btnOK").PerformClick()
+                                End Sub)
+            PressKey(form, Keys.F7)
+        End Using
+    End Sub
+
     ''' <summary>The program's My.Settings, and one of them read or written by name.</summary>
     Public Function Settings(program As Assembly) As Configuration.ApplicationSettingsBase
         Return program.GetType("AIOrder.My.MySettings").GetProperty("Default").GetValue(Nothing)
