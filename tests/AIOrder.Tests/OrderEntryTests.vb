@@ -224,15 +224,20 @@ Public Class AIOrderGridTests
         End Using
     End Sub
 
+    Private Function OpenGrid() As AIOrder.AO1011T2
+        Dim form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
     Private Function AppleItem(form As AIOrder.AO1011T2) As DataRow
         Return CType(GetPrivate(form, "_tableData"), DataTable).Select(String.Format("jan_code = '{0}'", Apple))(0)
     End Function
 
     <Fact>
     Public Sub EditsAreSavedAndTheItemsAIOrderRecalculated()
-        Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
-            form.Show()
-            Application.DoEvents()
+        Using form As AIOrder.AO1011T2 = OpenGrid()
             Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
             Assert.Equal(1, grid.DataSource.Count)
             Dim item As DataRow = AppleItem(form)
@@ -279,9 +284,7 @@ Public Class AIOrderGridTests
 
     <Fact>
     Public Sub F7ShowsTheSalesOfTheDaysInTheHeadersAndF11TheDefaultWeeks()
-        Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
-            form.Show()
-            Application.DoEvents()
+        Using form As AIOrder.AO1011T2 = OpenGrid()
             Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
             F7PicksTheDay(form, Today.AddDays(-15))
             Assert.StartsWith(Today.AddDays(-15).ToString("M/dd"), grid.HeaderColumns(13).Headers(0).Text)
@@ -299,9 +302,7 @@ Public Class AIOrderGridTests
     Public Sub AStocktakeBeforeTheStartDateIsNotTheItemsStock()
         File.WriteAllText("opstart.txt", Today.AddDays(-2).ToString("yyyyMMdd"))
         DBUtil.ExecuteNonQuery("update m_item set ai_data_kbn = '1'")
-        Using form As New AIOrder.AO1011T2("010", "S01", Today, Today.AddDays(2), Today.AddDays(-14), Today)
-            form.Show()
-            Application.DoEvents()
+        Using form As AIOrder.AO1011T2 = OpenGrid()
             Assert.Equal(0, Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList").DataSource.Count)
         End Using
     End Sub
