@@ -836,16 +836,7 @@ Public Class AO1011T
     ''' columns 1-7 and reloads those seven days' figures and notes.
     ''' </summary>
     Private Sub ChangePrevBaseDate(value As Date)
-        _prevBaseDate = value
-
-        Dim wdays() As String = {"日", "月", "火", "水", "木", "金", "土"}
-
-        For i As Integer = 0 To 6
-            ' Headers.Item(1) is the date tier of each past-week column and Headers.Item(4) its
-            ' memo; tier 2 weather follows _prevBaseDate through the paint handler.
-            psgOrderList.HeaderColumns.Item(i + 1).Headers.Item(1).Text = String.Format("{0} ({1})", _prevBaseDate.AddDays(i).ToString("M/dd"), wdays(_orderDate.AddDays(i).DayOfWeek))
-            psgOrderList.HeaderColumns.Item(i + 1).Headers.Item(4).DisplayKey = _prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")
-        Next
+        ShowWeek(value)
 
         Dim tmp As DataTable = DBUtil.ExecuteQuery(CreateTableDataSQL)
 
@@ -876,6 +867,20 @@ Public Class AO1011T
             Next
         Next
         psgOrderList.ChangeData()
+    End Sub
+
+    ''' <summary>Sets _prevBaseDate and writes its days into the past-week headers.</summary>
+    Private Sub ShowWeek(value As Date)
+        _prevBaseDate = value
+
+        Dim wdays() As String = {"日", "月", "火", "水", "木", "金", "土"}
+
+        For i As Integer = 0 To 6
+            ' Headers.Item(1) is the date tier of each past-week column and Headers.Item(4) its
+            ' memo; tier 2 weather follows _prevBaseDate through the paint handler.
+            psgOrderList.HeaderColumns.Item(i + 1).Headers.Item(1).Text = String.Format("{0} ({1})", _prevBaseDate.AddDays(i).ToString("M/dd"), wdays(_orderDate.AddDays(i).DayOfWeek))
+            psgOrderList.HeaderColumns.Item(i + 1).Headers.Item(4).DisplayKey = _prevBaseDate.AddDays(i).ToString("yyyy-MM-dd")
+        Next
     End Sub
 
     ''' <summary>
@@ -1373,7 +1378,7 @@ Public Class AO1011T
         ' Unsaved edits are discarded. The base date is reset before the reload because the query
         ' reads it.
         If MsgBox("現在の入力内容を取り消します。" + vbCrLf + "よろしいですか?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "AI 発注システム") = MsgBoxResult.Yes Then
-            ChangePrevBaseDate(_orderDate.AddDays(-7))
+            ShowWeek(_orderDate.AddDays(-7))
             LoadTableData()
         End If
     End Sub

@@ -354,17 +354,8 @@ Public Class AO1011T2
     End Sub
 
     Private Sub ChangePrevBaseDate(value As Date)
-        Dim weekNames As String() = {"日", "月", "火", "水", "木", "金", "土"}
+        ShowWeek(value)
 
-        _prevBaseDate = value
-        For i As Integer = 0 To 6
-            Me.psgOrderList.HeaderColumns(i + 13).Headers(0).Text =
-                $"{_prevBaseDate.AddDays(i).ToString("M/dd")} ({weekNames(_prevBaseDate.AddDays(i).DayOfWeek)})"
-        Next
-        For i As Integer = 7 To 13
-            Me.psgOrderList.HeaderColumns(i + 15).Headers(0).Text =
-                $"{_prevBaseDate.AddDays(i).ToString("M/dd")} ({weekNames(_prevBaseDate.AddDays(i).DayOfWeek)})"
-        Next
         Dim refData As DataTable
         refData = DBUtil.ExecuteQuery(CreateTableDataSQL())
         For i As Integer = 0 To refData.Rows.Count - 1
@@ -377,6 +368,21 @@ Public Class AO1011T2
             Next
         Next
         Me.psgOrderList.ChangeData()
+    End Sub
+
+    ''' <summary>Sets _prevBaseDate and writes its fourteen days into the sales headers.</summary>
+    Private Sub ShowWeek(value As Date)
+        Dim weekNames As String() = {"日", "月", "火", "水", "木", "金", "土"}
+
+        _prevBaseDate = value
+        For i As Integer = 0 To 6
+            Me.psgOrderList.HeaderColumns(i + 13).Headers(0).Text =
+                $"{_prevBaseDate.AddDays(i).ToString("M/dd")} ({weekNames(_prevBaseDate.AddDays(i).DayOfWeek)})"
+        Next
+        For i As Integer = 7 To 13
+            Me.psgOrderList.HeaderColumns(i + 15).Headers(0).Text =
+                $"{_prevBaseDate.AddDays(i).ToString("M/dd")} ({weekNames(_prevBaseDate.AddDays(i).DayOfWeek)})"
+        Next
     End Sub
 
     Private Sub SaveChanges()
@@ -509,7 +515,7 @@ Public Class AO1011T2
 
     Private Sub CancelInput()
         If MsgBox("現在の入力内容を取り消します。" & vbCrLf & "よろしいですか?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "AI 発注システム") = MsgBoxResult.Yes Then
-            ChangePrevBaseDate(_orderDate.AddDays(-14))
+            ShowWeek(_orderDate.AddDays(-14))
             LoadTableData()
         End If
     End Sub
