@@ -304,8 +304,9 @@ Public Class AO1022B
         Try
             Dim dgvNameValue As AIODataGridView = CType(sender, AIODataGridView)
 
-            If TypeOf dgvNameValue.Columns(e.ColumnIndex) Is DataGridViewTextBoxColumn Then
-                ' Entering a text cell starts editing with its text selected.
+            If TypeOf dgvNameValue.Columns(e.ColumnIndex) Is DataGridViewTextBoxColumn AndAlso Not dgvNameValue.Rows(e.RowIndex).IsNewRow Then
+                ' Entering a text cell starts editing with its text selected. On the new row typing
+                ' starts it: Mono's grid would edit the new row before adding its DataRowView.
                 dgvNameValue.BeginEdit(True)
             ElseIf TypeOf dgvNameValue.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn Then
                 Dim cmbColumn As DataGridViewComboBoxColumn = CType(dgvNameValue.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)

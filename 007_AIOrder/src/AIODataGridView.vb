@@ -22,4 +22,15 @@ Public Class AIODataGridView
         MyBase.OnCreateControl()
         MyBase.AutoSizeColumnsMode = _autoSizeColumnsMode
     End Sub
+
+    ''' <summary>
+    ''' Entering the new row first moves the bound list to the row above it. Mono's grid sets the
+    ''' list position to the new row's index, which the list clamps to its last row; from any other
+    ''' row that moves the current cell away, the DataRowView it adds then lies under the new row,
+    ''' and leaving the typed cell fails.
+    ''' </summary>
+    Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+        If rowIndex = NewRowIndex AndAlso rowIndex > 0 AndAlso DataSource IsNot Nothing Then BindingContext(DataSource, DataMember).Position = rowIndex - 1
+        Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+    End Function
 End Class

@@ -86,6 +86,18 @@ Public Class BaseForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' F1 to F12 go to KeyDown before any control sees them: under Mono the grid's cell editor
+    ''' keeps its keys from the form's KeyPreview.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        If keyData >= Keys.F1 AndAlso keyData <= Keys.F12 Then
+            OnKeyDown(New KeyEventArgs(keyData))
+            Return True
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub fkgFunctionKeyGuide_FunctionKeyDown(sender As Object, e As KeyEventArgs) Handles fkgFunctionKeyGuide.FunctionKeyDown
         RaiseEvent FunctionKeyDown(sender, e)
     End Sub

@@ -1,3 +1,5 @@
+Imports System.IO
+
 Public Class CodeNameMasterTests
     Inherits TestFolder
 
@@ -56,29 +58,24 @@ Public Class CodeNameMasterTests
     End Sub
 
     <Fact>
-    Public Sub F9WritesAddedAndChangedRowsButNoDoubleCode()
-        Using form As AIOrder.AO1022B = OpenMaster("001")
-            Names(form).Rows(0)("name") = "青果卸売"
-            Dim added As DataRow = Names(form).NewRow()
-            added("name_code") = "S03"
-            added("name") = "鮮魚卸"
-            added("value5") = "1"
-            Names(form).Rows.Add(added)
-            Using answers As New DialogAnswers
-                PressKey(form, Keys.F9)
-                Assert.Equal({"更新しました。"}, answers.Messages)
-            End Using
-            Assert.Equal({"S01|青果卸売|2", "S02|日配卸|1", "S03|鮮魚卸|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
+    Public Sub RowsTypedIntoTheGridAreWrittenByF9ButNoDoubleCode()
+        Using program As New RunningProgram(Path.GetFullPath("home"), "AO1022B.exe")
+            program.Click(140, 178)
+            program.Type("Fruit")
+            program.Click(80, 238)
+            For Each value As String In {"S01", "Fish", "1"}
+                program.Type(value)
+                program.Keys("Tab")
+            Next
+            program.Keys("F9 Return")
+            Assert.Equal({"S01|青果卸|2", "S02|日配卸|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
 
-            added = Names(form).NewRow()
-            added("name_code") = "S03"
-            Names(form).Rows.Add(added)
-            Using answers As New DialogAnswers
-                PressKey(form, Keys.F9)
-                Assert.Equal({"名称コード ""S03"" が重複しています。"}, answers.Messages)
-            End Using
-            Assert.Equal(3, Rows("select name_code from m_kbn_name where kbn_code = '001'").Count)
+            program.Click(80, 238)
+            program.Type("S03")
+            program.Keys("Tab F9 Return")
+            Assert.Equal(0, program.Close())
         End Using
+        Assert.Equal({"S01|Fruit|2", "S02|日配卸|1", "S03|Fish|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
     End Sub
 
     <Fact>

@@ -38,12 +38,6 @@ Public Module Screens
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Types text or presses keys on the screen (xdotool's type or key), as the keyboard does.</summary>
-    Public Sub OnKeyboard(command As String, keys As String)
-        RunningProgram.Xdotool(String.Format("{0} --delay 100 ""{1}""", command, keys))
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>F7 on an order grid, and the day picked in its calendar.</summary>
     Public Sub F7PicksTheDay(form As Form, day As Date)
         Using New DialogAnswers(Sub(dialog)
