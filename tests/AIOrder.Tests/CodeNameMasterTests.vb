@@ -21,6 +21,10 @@ Public Class CodeNameMasterTests
         Application.DoEvents()
     End Sub
 
+    Private Sub ClickCell(grid As AIODataGridView, column As Integer, row As Integer)
+        ClickOn(grid, grid.GetCellDisplayRectangle(column, row, False).Location + New Size(5, 5))
+    End Sub
+
     Private Function Names(form As AIOrder.AO1022B) As DataTable
         Return CType(Ctl(Of AIODataGridView)(form, "dgvNameValueList").DataSource, DataView).Table
     End Function
@@ -47,7 +51,7 @@ Public Class CodeNameMasterTests
     Public Sub F3RemovesTheRowPickedInTheGridAndF9DeletesIt()
         Using form As AIOrder.AO1022B = OpenMaster("001")
             Dim grid As AIODataGridView = Ctl(Of AIODataGridView)(form, "dgvNameValueList")
-            ClickOn(grid, grid.GetCellDisplayRectangle(1, 1, False).Location + New Size(5, 5))
+            ClickCell(grid, 1, 1)
             PressKey(form, Keys.F3)
             Using answers As New DialogAnswers
                 PressKey(form, Keys.F9)
@@ -81,13 +85,16 @@ Public Class CodeNameMasterTests
     <Fact>
     Public Sub UnsavedChangesAreAskedAboutAndNoKeepsThem()
         Using form As AIOrder.AO1022B = OpenMaster("001")
-            Names(form).Rows(0)("name") = "未保存"
+            Dim grid As AIODataGridView = Ctl(Of AIODataGridView)(form, "dgvNameValueList")
+            ClickCell(grid, 1, 0)
+            RunningProgram.Xdotool("type --delay 100 Unsaved")
+            ClickCell(grid, 1, 1)
             Using answers As New DialogAnswers
                 Choose(form, "004")
                 Assert.Single(answers.Messages)
             End Using
             Assert.Equal("001", CType(Ctl(Of ComboBox)(form, "ddlKbnCode").SelectedItem, DropDownListData).Key)
-            Assert.Equal("未保存", Names(form).Rows(0)("name"))
+            Assert.Equal("Unsaved", Names(form).Rows(0)("name"))
 
             Using answers As New DialogAnswers
                 PressKey(form, Keys.F12)
