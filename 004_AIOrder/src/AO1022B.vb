@@ -183,10 +183,16 @@ Public Class AO1022B
     ''' <returns></returns>
     Private Function IsExistsUncommitedRow() As Boolean
         Dim result As Boolean = False
+        ' A value typed into the grid counts too: under Mono it stays in the editor, or in its row's
+        ' edit, when the focus moves to the category list or F12 is pressed.
+        dgvNameValueList.EndEdit()
         ' Nothing until a category has been loaded, which counts as no changes.
         Dim dataView As DataView = CType(dgvNameValueList.DataSource, DataView)
 
         If dataView IsNot Nothing Then
+            For Each rowView As DataRowView In dataView
+                If Not rowView.IsNew Then rowView.EndEdit()
+            Next
             For Each row As DataRow In dataView.Table.Rows
                 ' Any added, modified or deleted row counts as unsaved.
                 If row.RowState <> DataRowState.Unchanged Then

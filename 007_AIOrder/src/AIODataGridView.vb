@@ -33,4 +33,22 @@ Public Class AIODataGridView
         If rowIndex = NewRowIndex AndAlso rowIndex > 0 AndAlso DataSource IsNot Nothing Then BindingContext(DataSource, DataMember).Position = rowIndex - 1
         Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
     End Function
+
+    ''' <summary>
+    ''' Text cells that leave their row alone when the value is unchanged: Mono's grid writes each
+    ''' edited cell back when the edit ends, changed or not, and the DataRow then counts as modified.
+    ''' </summary>
+    Private Class TextBoxCell
+        Inherits DataGridViewTextBoxCell
+
+        Protected Overrides Function SetValue(rowIndex As Integer, value As Object) As Boolean
+            If Equals(GetValue(rowIndex), value) Then Return False
+            Return MyBase.SetValue(rowIndex, value)
+        End Function
+    End Class
+
+    Protected Overrides Sub OnColumnAdded(e As DataGridViewColumnEventArgs)
+        If TypeOf e.Column Is DataGridViewTextBoxColumn Then e.Column.CellTemplate = New TextBoxCell
+        MyBase.OnColumnAdded(e)
+    End Sub
 End Class

@@ -86,9 +86,17 @@ Public Class CodeNameMasterTests
     Public Sub UnsavedChangesAreAskedAboutAndNoKeepsThem()
         Using form As AIOrder.AO1022B = OpenMaster("001")
             Dim grid As AIODataGridView = Ctl(Of AIODataGridView)(form, "dgvNameValueList")
+            ClickCell(grid, 1, 1)
+            ClickCell(grid, 1, 0)
+            Using answers As New DialogAnswers
+                Choose(form, "004")
+                Choose(form, "001")
+                Assert.Empty(answers.Messages)
+            End Using
+
             ClickCell(grid, 1, 0)
             RunningProgram.Xdotool("type --delay 100 Unsaved")
-            ClickCell(grid, 1, 1)
+            Application.DoEvents()
             Using answers As New DialogAnswers
                 Choose(form, "004")
                 Assert.Single(answers.Messages)
