@@ -33,13 +33,22 @@ Public Class OrderSheetTests
 
     ''' <summary>The lines of text and bars a page holds between x = 100 and 230 (1/100 inch): codes and item names.</summary>
     Private Function Lines(page As Bitmap) As Integer
+        Return Bands(page.Height, Function(y) Enumerable.Range(100, 130).Any(Function(x) page.GetPixel(x, y).GetBrightness() < 0.5))
+    End Function
+
+    ''' <summary>The rules drawn across a page from x = 100 to 700 above y = bottom: under the heading and under each row.</summary>
+    Private Function Rules(page As Bitmap, bottom As Integer) As Integer
+        Return Bands(bottom, Function(y) Enumerable.Range(100, 600).All(Function(x) page.GetPixel(x, y).GetBrightness() < 0.8))
+    End Function
+
+    ''' <summary>The bands of pixel rows above y = bottom that are dark.</summary>
+    Private Function Bands(bottom As Integer, dark As Func(Of Integer, Boolean)) As Integer
         Dim count As Integer = 0
         Dim inked As Boolean = False
-        For y As Integer = 0 To page.Height - 1
-            Dim row As Integer = y
-            Dim dark As Boolean = Enumerable.Range(100, 130).Any(Function(x) page.GetPixel(x, row).GetBrightness() < 0.5)
-            If dark AndAlso Not inked Then count += 1
-            inked = dark
+        For y As Integer = 0 To bottom - 1
+            Dim darkRow As Boolean = dark(y)
+            If darkRow AndAlso Not inked Then count += 1
+            inked = darkRow
         Next
         Return count
     End Function
@@ -155,6 +164,8 @@ Public Class OrderSheetTests
                     Sheet().DrawPage(g, 1, 1)
                 End Using
                 Assert.InRange(Lines(paper), Lines(drawn) - 3, Lines(drawn) + 3)
+                ' the rules under the heading and under each of the 13 rows lie above the footer at 275 mm
+                Assert.Equal(14, Rules(paper, CInt(275 / 25.4 * 100)))
             End Using
 
             Ctl(Of TextBox)(form, "txtSellerCode").Text = "S02"
