@@ -114,9 +114,9 @@ Public Class AO1022B
     ''' </summary>
     Private Sub LoadKbnList()
 
-        ' The category list is the kbn_code "000" rows other than name_code "000"; each row's
-        ' name_code becomes a selectable category key.
-        Dim dataTbl As DataTable = DBUtil.ExecuteQuery(String.Format("select * from m_kbn_name where kbn_code = '{0}' and name_code <> '{1}'", "000", "000"))
+        ' The category list is the kbn_code "000" rows, the category master "000" itself included;
+        ' each row's name_code becomes a selectable category key.
+        Dim dataTbl As DataTable = DBUtil.ExecuteQuery(String.Format("select * from m_kbn_name where kbn_code = '{0}'", "000"))
         Dim listData As New DropDownListDataList
 
         For Each dr As DataRow In dataTbl.Rows
@@ -277,9 +277,9 @@ Public Class AO1022B
                                                    DBUtil.Q(selectedItemData.Key), DBUtil.Q(row("name_code")), DBUtil.Q(row("name")), DBUtil.Q(row("value1")), DBUtil.Q(row("value2")), DBUtil.Q(row("value3")), DBUtil.Q(row("value4")),
                                                    DBUtil.Q(row("value5")), DBUtil.Q(row("value6")), DBUtil.Q(row("value7")), DBUtil.Q(row("value8")), DBUtil.Q(row("value9")), DBUtil.Q(row("value10")))
                             Case DataRowState.Modified '更新
-                                sql = String.Format("update m_kbn_name set name = {2}, value1 = {3}, value2 = {4}, value3 = {5}, value4 = {6}, value5 = {7}, value6 = {8}, value7 = {9}, value8 = {10}, value9 = {11}, value10 = {12} where kbn_code = {0} and name_code = {1}",
+                                sql = String.Format("update m_kbn_name set name_code = {1}, name = {2}, value1 = {3}, value2 = {4}, value3 = {5}, value4 = {6}, value5 = {7}, value6 = {8}, value7 = {9}, value8 = {10}, value9 = {11}, value10 = {12} where kbn_code = {0} and name_code = {13}",
                                         DBUtil.Q(selectedItemData.Key), DBUtil.Q(row("name_code")), DBUtil.Q(row("name")), DBUtil.Q(row("value1")), DBUtil.Q(row("value2")), DBUtil.Q(row("value3")), DBUtil.Q(row("value4")),
-                                        DBUtil.Q(row("value5")), DBUtil.Q(row("value6")), DBUtil.Q(row("value7")), DBUtil.Q(row("value8")), DBUtil.Q(row("value9")), DBUtil.Q(row("value10")))
+                                        DBUtil.Q(row("value5")), DBUtil.Q(row("value6")), DBUtil.Q(row("value7")), DBUtil.Q(row("value8")), DBUtil.Q(row("value9")), DBUtil.Q(row("value10")), DBUtil.Q(row("name_code", DataRowVersion.Original)))
                             Case DataRowState.Deleted '削除
                                 sql = String.Format("delete from m_kbn_name where kbn_code = {0} and name_code = {1}",
                                         DBUtil.Q(selectedItemData.Key), DBUtil.Q(row("name_code", DataRowVersion.Original)))

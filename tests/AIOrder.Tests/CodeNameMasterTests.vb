@@ -77,9 +77,13 @@ Public Class CodeNameMasterTests
             program.Click(80, 238)
             program.Type("S03")
             program.Keys("Tab F9 Return")
+            ' a code changed in the grid renames its row
+            program.Click(80, 208)
+            program.Type("S05")
+            program.Keys("Tab F9 Return")
             Assert.Equal(0, program.Close())
         End Using
-        Assert.Equal({"S01|Fruit|2", "S02|日配卸|1", "S03|Fish|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
+        Assert.Equal({"S01|Fruit|2", "S03|Fish|1", "S05|日配卸|1"}, Rows("select name_code, name, value5 from m_kbn_name where kbn_code = '001' order by name_code"))
     End Sub
 
     <Fact>
