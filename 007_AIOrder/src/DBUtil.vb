@@ -54,6 +54,7 @@ Public Class DBUtil
             cmd.CommandTimeout = 0
             sda.Fill(dt)
         End Using
+        cmd.Dispose()
         Return dt
     End Function
 
@@ -233,6 +234,7 @@ Public Class DBUtilSqlServer
             cmd.CommandTimeout = 0
             sda.Fill(dt)
         End Using
+        cmd.Dispose()
         Return dt
     End Function
 

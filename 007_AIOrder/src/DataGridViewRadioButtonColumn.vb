@@ -29,7 +29,7 @@ Public Class DataGridViewRadioButtonColumn
         End Set
     End Property
 
-    Private _groupName As String
+    Private _groupName As String = "defaultGroup"
 
     <Browsable(True), DefaultValue(GetType(String), "defaultGroup")> _
     Public Property GroupName() As String
@@ -120,7 +120,7 @@ Public Class DataGridViewRadioButtonCell
                     Dim bval As Boolean = cdraEach.Index = cdraClicked.Index
                     If _val(cellEach.Value) <> bval Then
                         cellEach.Value = bval
-                        Dim dgvcea As New DataGridViewCellEventArgs(columnIndex, rowIndex)
+                        Dim dgvcea As New DataGridViewCellEventArgs(col.Index, rowIndex)
                         Me.RaiseCellValueChanged(dgvcea)
                         Me.DataGridView.InvalidateCell(cellEach)
                         Me.DataGridView.NotifyCurrentCellDirty(True)

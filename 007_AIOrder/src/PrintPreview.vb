@@ -134,12 +134,15 @@ Public Class PrintPreview
         If page > _pc.MaxPage Then
             page = _pc.MaxPage
             txtPage.Text = page.ToString
+        ElseIf page < 1 Then
+            page = 1
+            txtPage.Text = page.ToString
         End If
         ChangePage(page)
     End Sub
 
     ''' <summary>
-    ''' Enter applies the same page cap as leaving the box does. Non-numeric text is ignored here.
+    ''' Enter applies the same page bounds as leaving the box does. Non-numeric text is ignored here.
     ''' </summary>
     Private Sub txtPage_KeyDown(sender As Object, e As KeyEventArgs) Handles txtPage.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -147,6 +150,9 @@ Public Class PrintPreview
             If Integer.TryParse(txtPage.Text, page) Then
                 If page > _pc.MaxPage Then
                     page = _pc.MaxPage
+                    txtPage.Text = page.ToString
+                ElseIf page < 1 Then
+                    page = 1
                     txtPage.Text = page.ToString
                 End If
                 ChangePage(page)
@@ -175,7 +181,9 @@ Public Class PrintPreview
             ' Otherwise a second print would start where the last one stopped.
             _printingPage = 1
             pd.Print()
+            pd.Dispose()
         End If
+        pdi.Dispose()
     End Sub
 
     ''' <summary>

@@ -37,7 +37,7 @@ Public Class TitleLabel
     <System.ComponentModel.Category("Appearance")>
     Public WriteOnly Property ProgramVersion() As Version
         Set(value As Version)
-            lblProgramVersion.Text = String.Format("Ver. {0}.{1}.{2}", value.Major, value.Minor, value.Revision)
+            lblProgramVersion.Text = String.Format("Ver. {0}.{1}.{2}", value.Major, value.Minor, value.Build)
         End Set
     End Property
 

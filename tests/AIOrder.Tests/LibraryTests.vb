@@ -106,9 +106,13 @@ Public Class RadioButtonColumnTests
             grid.DataSource = table
             form.Show()
             Application.DoEvents()
+            Dim changed As New List(Of Integer)
+            AddHandler grid.CellValueChanged, Sub(sender, e) changed.Add(e.ColumnIndex)
             ClickOn(grid, grid.GetCellDisplayRectangle(1, 1, False).Location + New Size(8, 8))
             grid.EndEdit()
             Assert.Equal({"True|False", "False|True"}, table.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+            ' each changed cell is reported under its own column
+            Assert.Equal(changed.Where(Function(c) c = 0).Count(), changed.Where(Function(c) c = 1).Count())
         End Using
     End Sub
 End Class
