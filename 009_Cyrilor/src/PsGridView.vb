@@ -51,14 +51,16 @@ Public Class PsGridView
             If _dataSource IsNot Nothing Then
                 ' Numbers the table rows 1 to N in table order, not view order, so an edited row
                 ' can be found again wherever the view puts it. Assigning a view over the same
-                ' table twice throws, since the column name is already taken. Rows added later get
-                ' no number.
+                ' table twice throws, since the column name is already taken. Rows added later are
+                ' numbered on from N + 1.
                 Dim rownumCol As New DataColumn("@@rownum", GetType(Integer))
                 _dataSource.Table.Columns.Add(rownumCol)
                 Dim rowCount As Integer = _dataSource.Table.Rows.Count
                 For i As Integer = 1 To rowCount
                     _dataSource.Table.Rows(i - 1).Item("@@rownum") = i
                 Next
+                rownumCol.AutoIncrementSeed = rowCount + 1
+                rownumCol.AutoIncrement = True
             End If
         End Set
     End Property
@@ -97,7 +99,7 @@ Public Class PsGridView
     End Sub
 
     Private Sub DrawTableImage(ByVal g As Graphics, scrollX As Integer, scrollY As Integer)
-        If _headerColumns.Count = 0 OrElse _fieldColumns.Count = 0 Then
+        If _headerColumns.Count = 0 OrElse _fieldColumns.Count = 0 OrElse _dataSource Is Nothing Then
             Return
         End If
         Dim fontHeader As New Font("メイリオ", 12)
@@ -240,6 +242,7 @@ Public Class PsGridView
                         End If
                     End If
                     g.DrawString(displayText, fontHeader, foreBrush, New RectangleF(posX1, posY1, width, height), stringFormat)
+                    stringFormat.Dispose()
                     If spanTierHeight > 0 Then
                         ' Changing the loop variable skips the tiers covered by this cell's
                         ' RowSpan in this column.
@@ -334,6 +337,7 @@ Public Class PsGridView
                 stringFormat.LineAlignment = HeaderColumns(ColumnIndex).Headers(TierIndex).LineAlignment
                 stringFormat.FormatFlags = StringFormatFlags.NoWrap
                 g.DrawString(displayText, fontHeader, Brushes.Black, New RectangleF(posX1, posY1, width, height), stringFormat)
+                stringFormat.Dispose()
                 Dim e As New PaintEventArgs(g, New Rectangle(posX1, posY1, width, height))
                 ' Raised after the default drawing and only for cells that were not culled, so
                 ' handlers draw on top of it.
@@ -344,6 +348,9 @@ Public Class PsGridView
             Next
             x += HeaderColumns(ColumnIndex).Width
         Next
+        fontHeader.Dispose()
+        penBorder.Dispose()
+        pen.Dispose()
     End Sub
     Private Sub picTableData_MouseWheel(sender As Object, e As MouseEventArgs) Handles picTableData.MouseWheel
         ' Steps by SmallChange, which is one data row once SetScrollBarMaximum has set it, and
@@ -425,7 +432,7 @@ Public Class PsGridView
                 picTableData.Width -= vsbTableData.Width
             End If
             ' Example: header 60, row height 90, 10 rows and a 300 pixel picture give pageRowCount
-            ' 2 and a step of 180. Maximum is then ceil(600 / 180) * 180 + 180 = 900. With
+            ' 2 and a step of 180. Maximum is then ceil(660 / 180) * 180 + 180 = 900. With
             ' LargeChange 180 the highest reachable value is 721, past the 660 needed to show the
             ' last row.
             Dim pageRowCount As Integer = CInt(Math.Floor((picTableData.Height - headerHeight) / rowHeight))
@@ -435,7 +442,7 @@ Public Class PsGridView
                 pageRowCount = 1
             End If
             Dim value As Integer = pageRowCount * rowHeight
-            vsbTableData.Maximum = Math.Ceiling((bodyHeight - picTableData.Height) / value) * value + value
+            vsbTableData.Maximum = Math.Ceiling((headerHeight + bodyHeight - picTableData.Height) / value) * value + value
             vsbTableData.LargeChange = value
             vsbTableData.SmallChange = rowHeight
         ElseIf vsbTableData.Visible Then
@@ -473,9 +480,13 @@ Public Class PsGridView
 
     ''' <summary>
     ''' Maps the click to content coordinates by adding the scroll offsets. Clicks in the header
-    ''' band, below the last row or right of the last column raise nothing.
+    ''' band, below the last row or right of the last column, or before the columns and the data
+    ''' source are set, raise nothing.
     ''' </summary>
     Private Sub picTableData_MouseDown(sender As Object, e As MouseEventArgs) Handles picTableData.MouseDown
+        If _headerColumns.Count = 0 OrElse _fieldColumns.Count = 0 OrElse _dataSource Is Nothing Then
+            Return
+        End If
         Dim rowIndex As Integer = Integer.MinValue
         Dim columnIndex As Integer = Integer.MinValue
         Dim tierIndex As Integer = Integer.MinValue
@@ -652,7 +663,7 @@ Public Class PsGridView
         picTableData.Refresh()
     End Sub
     Private Sub txtEditBox_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs)
-        ' Any exception in this block, including one from an EditBoxKeyDown handler, is discarded.
+        ' Any exception in this block, including one from an EditBoxKeyDown handler, is shown.
         Try
             Dim dt As DataTable = DataSource.ToTable
             ' Copied before SubmitEdit resets the edit fields to Integer.MinValue.
@@ -738,7 +749,7 @@ Public Class PsGridView
             ' move.
             RaiseEvent EditBoxKeyDown(Me, e, dt.Rows(row).Item("@@rownum") - 1, row, column, tier)
         Catch ex As Exception
-
+            Util.ShowCriticalMessage(ex)
         End Try
     End Sub
     Private Sub txtEditBox_KeyPress(ByVal sender As System.Object, ByVal e As KeyPressEventArgs)

@@ -114,6 +114,23 @@ Public Class PsGridViewTests
             CallPrivate(grid, "picTableData_MouseDown", picture, New MouseEventArgs(MouseButtons.Left, 1, 50, 45, 0))
             Assert.Equal({0, 0, 0, 0}, clicks(1))
             Assert.Empty(grid.Controls.OfType(Of TextBox))
+
+            ' a row added after the data source is edited like the others
+            table.Rows.Add("ぶどう", DBNull.Value, DBNull.Value)
+            grid.ChangeData()
+            CallPrivate(grid, "picTableData_MouseDown", picture, New MouseEventArgs(MouseButtons.Left, 1, 150, 160, 0))
+            Assert.Equal({2, 2, 1, 0}, clicks(2))
+            grid.Controls.OfType(Of TextBox).Single().Text = "7"
+            CallPrivate(grid, "txtEditBox_KeyDown", grid.Controls.OfType(Of TextBox).Single(), New KeyEventArgs(Windows.Forms.Keys.Enter))
+            Assert.Equal(7, table.Rows(2)("quantity"))
+
+            ' before a data source is set the grid draws and takes clicks without failing
+            grid.DataSource = Nothing
+            Using bmp As New Bitmap(300, 200), g As Graphics = Graphics.FromImage(bmp)
+                CallPrivate(grid, "DrawTableImage", g, 0, 0)
+            End Using
+            CallPrivate(grid, "picTableData_MouseDown", picture, New MouseEventArgs(MouseButtons.Left, 1, 150, 100, 0))
+            Assert.Equal(3, clicks.Count)
         End Using
     End Sub
 End Class
