@@ -189,6 +189,9 @@ namespace AIOrder
 
         private void AO9903B_FunctionKeyDown(object sender, KeyEventArgs e)
         {
+            // While a run locks the inputs, F9 and F12 pumped by its DoEvents are ignored.
+            if (!dtpOrderDate.Enabled)
+                return;
             if (e.KeyCode == Keys.F9)
             {
                 // Inputs are locked first so they cannot be edited while DoEvents pumps messages
@@ -201,19 +204,25 @@ namespace AIOrder
                 // not repaint before the long call blocks.
                 Application.DoEvents();
 
-                using (var DB = new DBUtil())
+                try
                 {
-                    // Empty department and JAN text are passed through unchanged. Per the
-                    // on-screen hint, leaving both blank recalculates every product.
-                    AIOrderUtil.CalcAIOrder(DB, dtpOrderDate.Value, txtBumonCode.Text, txtJanCode.Text,
-                        new AIOrderUtil.RenewProgressDelegate(RenewProgress));
+                    using (var DB = new DBUtil())
+                    {
+                        // Empty department and JAN text are passed through unchanged. Per the
+                        // on-screen hint, leaving both blank recalculates every product.
+                        AIOrderUtil.CalcAIOrder(DB, dtpOrderDate.Value, txtBumonCode.Text, txtJanCode.Text,
+                            new AIOrderUtil.RenewProgressDelegate(RenewProgress));
+                    }
+                    lblProgress.Text = string.Empty;
+                    Application.DoEvents();
+                    Interaction.MsgBox("AI発注数再計算が完了しました。", MsgBoxStyle.Information, "AI 発注システム");
                 }
-
-                // If CalcAIOrder throws, nothing from here on runs: the inputs stay disabled and
-                // the progress text stays on screen.
-                lblProgress.Text = string.Empty;
-                Application.DoEvents();
-                Interaction.MsgBox("AI発注数再計算が完了しました。", MsgBoxStyle.Information, "AI 発注システム");
+                catch (Exception ex)
+                {
+                    // A failed run is shown as such, and the inputs are unlocked again.
+                    lblProgress.Text = string.Empty;
+                    Util.ShowCriticalMessage(ex);
+                }
                 dtpOrderDate.Enabled = true;
                 txtBumonCode.Enabled = true;
                 txtJanCode.Enabled = true;

@@ -715,7 +715,7 @@ Public Class AIOrderUtil
         "left join m_kbn_name kn1 on kn1.kbn_code = {17} and kn1.name_code = i.seller_code " +
         "left join m_kbn_name kn4 on kn4.kbn_code = {18} and kn4.name_code = i.bumon_code " +
         "left join m_kbn_name kn12 on kn12.kbn_code = {17} and kn12.name_code = kn4.value2 " +
-        "left join m_kbn_name kn5 on kn5.kbn_code = {19} and kn5.value2 = i.class_code " +
+        "left join m_kbn_name kn5 on kn5.kbn_code = {19} and kn5.name_code = i.class_code " +
         "left join m_kbn_name kn13 on kn13.kbn_code = {17} and kn13.name_code = kn5.value2 " +
         "left join t_stock s on s.jan_code = i.jan_code and strftime('%Y%m%d', s.insert_datetime) >= {20} " +
         "where (i.interval_type is not null or kn5.value2 is not null or kn4.value2 is not null) " +
@@ -781,7 +781,7 @@ Public Class AIOrderUtil
         "left join m_kbn_name kn1 on kn1.kbn_code = {17} and kn1.name_code = i.seller_code " +
         "left join m_kbn_name kn4 on kn4.kbn_code = {18} and kn4.value1 = i.bumon_code " +
         "left join m_kbn_name kn12 on kn12.kbn_code = {17} and kn12.name_code = kn4.value2 " +
-        "left join m_kbn_name kn5 on kn5.kbn_code = {19} and kn5.value2 = i.class_code " +
+        "left join m_kbn_name kn5 on kn5.kbn_code = {19} and kn5.name_code = i.class_code " +
         "left join m_kbn_name kn13 on kn13.kbn_code = {17} and kn13.name_code = kn5.value2 " +
         "left join t_stock s on s.jan_code = i.jan_code and strftime('%Y%m%d', s.insert_datetime) >= {20} " +
         "where i2.jan_code in (select jan_code from m_item_set)",

@@ -14,7 +14,14 @@ Public Class RecalculationTests
             Application.DoEvents()
             Dim progress As New List(Of String)
             Dim locked As New List(Of Boolean)
-            AddHandler Ctl(Of Label)(form, "lblProgress").TextChanged, Sub(s, e) progress.Add(CType(s, Label).Text)
+            ' F9 and F12 pressed again while the run goes on are ignored
+            AddHandler Ctl(Of Label)(form, "lblProgress").TextChanged, Sub(s, e)
+                                                                          progress.Add(CType(s, Label).Text)
+                                                                          If progress.Count = 1 Then
+                                                                              PressKey(form, Keys.F9)
+                                                                              PressKey(form, Keys.F12)
+                                                                          End If
+                                                                      End Sub
             AddHandler Ctl(Of DateTimePicker)(form, "dtpOrderDate").EnabledChanged, Sub(s, e) locked.Add(Not CType(s, Control).Enabled)
             Using answers As New DialogAnswers
                 PressKey(form, Keys.F9)
@@ -22,6 +29,7 @@ Public Class RecalculationTests
             End Using
             Assert.Equal({"AI発注数計算中...", ""}, progress)
             Assert.Equal({True, False}, locked)
+            Assert.True(form.Visible)
             Assert.Equal(3, Rows("select * from t_ai_order").Count)
 
             DBUtil.ExecuteNonQuery("delete from t_ai_order")
@@ -137,7 +145,7 @@ Public Class CalcAIOrderRuleTests
         Assert.Equal("11", Calculate())
         ' the class's order point 2.5 with 6 to an order unit: ordered once 6 x 0.5 are sold since the last order
         Change(String.Format("update m_item set ai_data_kbn = null, require_stock = null, upper_cut_days = null, class_code = 'C1', quantity_per_order_unit = 6 where jan_code = '{0}';" &
-                             "insert into m_kbn_name (kbn_code, name_code, name, value2, value10) values ('005', '001', '果物', 'C1', '2.5')", Item))
+                             "insert into m_kbn_name (kbn_code, name_code, name, value10) values ('005', 'C1', '果物', '2.5')", Item))
         OrderedDaysAgo(1)
         Assert.Equal("1", Calculate())
     End Sub
