@@ -189,10 +189,12 @@ Public Class AO1011B
                 Dim form As Form = New AO1011T(item.Key, txtSellerCode.Text, dtpOrderDate.Value, dtpArriveDate.Value)
                 Me.Hide()
                 form.ShowDialog()
+                form.Dispose()
             Else
                 Dim form As Form = New AO1011T2(item.Key, txtSellerCode.Text, dtpOrderDate.Value, dtpArriveDate.Value, dtpLastOrderDateFrom.Value, dtpLastOrderDateTo.Value)
                 Me.Hide()
                 form.ShowDialog()
+                form.Dispose()
             End If
 
             ' Without a preset department the form comes back for another entry. With one it

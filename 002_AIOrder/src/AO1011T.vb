@@ -667,7 +667,7 @@ Public Class AO1011T
                 Dim col As Integer = column + 3
                 Dim arriveCol As Integer
                 Dim dr As DataRow = _tableData.Rows(sourceRow)
-                Dim orderQuantity As Integer = dr(String.Format("order_quantity{0}", col))
+                Dim orderQuantity As Integer = DBUtil.NullToZero(dr(String.Format("order_quantity{0}", col)))
                 Dim quantityPerOrderUnit As Integer = dr("quantity_per_order_unit")
                 ' Lead days are the arrive date minus the order date. For example, ordering Monday
                 ' for a Wednesday arrival gives 2, so the arrival is written two suffixes later.
@@ -973,10 +973,10 @@ Public Class AO1011T
         End If
 
         cnt = 0
-        ' The count covers the fourteen days 1-14 that have a non-null sales value, while
-        ' period_total sums days 8-14 only. For example, period_total 21 with 7 counted days gives
-        ' an average of 3.0.
-        For i As Integer = 1 To 14
+        ' The count covers the days 8-14 that have a non-null sales value, the days that
+        ' period_total sums. For example, period_total 21 with 7 counted days gives an average of
+        ' 3.0.
+        For i As Integer = 8 To 14
             If dr("sell_quantity" & i) IsNot DBNull.Value Then
                 cnt += 1
             End If
@@ -985,7 +985,7 @@ Public Class AO1011T
         If cnt > 0 Then
             avg_sell_quantity = dr("period_total") / cnt
         Else
-            ' With no sales on any of the fourteen days, the average is 0 rather than a division
+            ' With no sales on any of the seven days, the average is 0 rather than a division
             ' by zero.
             avg_sell_quantity = 0
         End If
@@ -1541,9 +1541,9 @@ Public Class AO1011T
             " from m_item i" &
             " left join m_kbn_name kn1 on kn1.kbn_code = {42} and kn1.name_code = i.seller_code" &
             " left join m_kbn_name kn4 on kn4.kbn_code = {43} and kn4.value1 = i.bumon_code" &
-            " left join m_kbn_name kn12 on kn12.kbn_code = {42} and kn12.name_code = kn4.value2" &
-            " left join m_kbn_name kn5 on kn5.kbn_code = {44} and kn5.value2 = i.class_code" &
-            " left join m_kbn_name kn13 on kn13.kbn_code = {42} and kn13.name_code = kn5.value2" &
+            " left join m_kbn_name kn12 on kn12.kbn_code = {42} and kn12.name_code = kn4.value1" &
+            " left join m_kbn_name kn5 on kn5.kbn_code = {44} and kn5.name_code = i.class_code" &
+            " left join m_kbn_name kn13 on kn13.kbn_code = {42} and kn13.name_code = kn5.value1" &
             " left join t_stock s on s.jan_code = i.jan_code and strftime('%Y%m%d', s.insert_datetime) >= {50}" &
             " left join m_kbn_name sell_quantity_diary8 on sell_quantity_diary8.kbn_code = {45} and sell_quantity_diary8.name_code = (select d1.value from t_diary d1 where d1.jan_code = i.jan_code and d1.eos_code = i.eos_code and d1.diary_date = {7} and d1.tier = 1 )" &
             " left join m_kbn_name sell_quantity_diary9 on sell_quantity_diary9.kbn_code = {45} and sell_quantity_diary9.name_code = (select d2.value from t_diary d2 where d2.jan_code = i.jan_code and d2.eos_code = i.eos_code and d2.diary_date = {8} and d2.tier = 1 )" &

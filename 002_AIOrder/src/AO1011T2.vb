@@ -590,9 +590,9 @@ left join t_ai_order aio
 on aio.order_date = {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))} and aio.jan_code = i.jan_code and aio.eos_code = i.eos_code
 left join m_kbn_name kn1 on kn1.kbn_code = {DBUtil.Q("001")} and kn1.name_code = i.seller_code
 left join m_kbn_name kn4 on kn4.kbn_code = {DBUtil.Q("004")} and kn4.name_code = i.bumon_code
-left join m_kbn_name kn12 on kn12.kbn_code = {DBUtil.Q("001")} and kn12.name_code = kn4.value2
-left join m_kbn_name kn5 on kn5.kbn_code = {DBUtil.Q("005")} and kn5.value2 = i.class_code
-left join m_kbn_name kn13 on kn13.kbn_code = {DBUtil.Q("001")} and kn13.name_code = kn5.value2
+left join m_kbn_name kn12 on kn12.kbn_code = {DBUtil.Q("001")} and kn12.name_code = kn4.value1
+left join m_kbn_name kn5 on kn5.kbn_code = {DBUtil.Q("005")} and kn5.name_code = i.class_code
+left join m_kbn_name kn13 on kn13.kbn_code = {DBUtil.Q("001")} and kn13.name_code = kn5.value1
 left join t_stock s on s.jan_code = i.jan_code and strftime('%Y%m%d', s.insert_datetime) >= {DBUtil.Q(_operationStart.ToString("yyyyMMdd"))}
 where i.bumon_code = {DBUtil.Q(_bumonCode)}
 and i.jan_code not in (select jan_code from m_item_set)

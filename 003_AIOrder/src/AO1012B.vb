@@ -96,6 +96,7 @@ Public Class AO1012B
         ' The form is hidden while the modal preview is open and shown again after it closes.
         Me.Hide()
         preview.ShowDialog()
+        preview.Dispose()
         Me.Show()
     End Sub
 #End Region
@@ -106,9 +107,11 @@ Public Class AO1012B
         frm.CustomerCd = txtSellerCode.Text
         ' Cancelling keeps the current code.
         If frm.ShowDialog <> DialogResult.OK Then
+            frm.Dispose()
             Exit Sub
         End If
         txtSellerCode.Text = frm.CustomerCd
+        frm.Dispose()
         txtSellerCode_Validated(txtSellerCode, EventArgs.Empty)
     End Sub
 #End Region

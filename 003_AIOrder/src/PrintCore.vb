@@ -46,7 +46,7 @@ Public Class PrintCore
         ' matches all departments of the seller.
         If _bumonCode = String.Empty Then
             where = String.Format(
-                "o.order_date = {0} and o.arrive_date = {1} and ifnull(i.seller_code, ifnull(kn4.value2, kn5.value2)) = {2} and o.order_kbn = {3} ",
+                "o.order_date = {0} and o.arrive_date = {1} and ifnull(i.seller_code, ifnull(kn4.value1, kn5.value1)) = {2} and o.order_kbn = {3} ",
                 DBUtil.Q(_orderDate.ToString("yyyy-MM-dd")), DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd")),
                 DBUtil.Q(_sellerCode), DBUtil.Q(_orderKbn))
         Else
@@ -54,7 +54,7 @@ Public Class PrintCore
             ' back to the kbn 004 entry for the item's department, then to the kbn 005 entry for
             ' its class.
             where = String.Format(
-                "o.order_date = {0} and o.arrive_date = {1} and ifnull(i.seller_code, ifnull(kn4.value2, kn5.value2)) = {2} and i.bumon_code = {3} and o.order_kbn = {4} ",
+                "o.order_date = {0} and o.arrive_date = {1} and ifnull(i.seller_code, ifnull(kn4.value1, kn5.value1)) = {2} and i.bumon_code = {3} and o.order_kbn = {4} ",
                 DBUtil.Q(_orderDate.ToString("yyyy-MM-dd")), DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd")),
                 DBUtil.Q(_sellerCode), DBUtil.Q(_bumonCode), DBUtil.Q(_orderKbn))
         End If
@@ -338,5 +338,10 @@ Public Class PrintCore
         ' The footer is fixed at 275 mm regardless of how many rows were drawn. It reads "0" as
         ' the total when MaxPage is 0.
         g.DrawString(String.Format("{0} / {1} ページ", page, _maxPage), font, Brushes.Black, New PointF(Util.MmToCI(105)*magnification, Util.MmToCI(275)*magnification), strFormatC)
+        font.Dispose()
+        fontTitle.Dispose()
+        strFormatL.Dispose()
+        strFormatR.Dispose()
+        strFormatC.Dispose()
     End Sub
 End Class

@@ -124,6 +124,8 @@ Public Class OrderGridTests
             End Using
             Assert.Equal("特売", data.Rows(src)("sell_quantity_diary8_name"))
 
+            CallPrivate(form, "psgOrderList_EditBoxKeyDown", grid, New KeyEventArgs(Keys.Enter), src, 0, 12, 2)
+            Assert.Equal(0L, data.Rows(src)("arrive_quantity17"))
             data.Rows(src)("order_quantity15") = 3
             CallPrivate(form, "psgOrderList_EditBoxKeyDown", grid, New KeyEventArgs(Keys.Enter), src, 0, 12, 2)
             Assert.Equal(18L, data.Rows(src)("arrive_quantity17"))
@@ -166,7 +168,7 @@ Public Class OrderGridTests
             Assert.Equal(12L, data.Rows(src)("sell_quantity8"))
 
             CallPrivate(form, "psgOrderList_EditBoxKeyDown", grid, New KeyEventArgs(Keys.Add), src, 0, 12, 2)
-            Assert.Equal(2, CInt(data.Rows(src)("order_quantity15")))
+            Assert.Equal(3, CInt(data.Rows(src)("order_quantity15")))
             data.Rows(src)("order_quantity15") = DBNull.Value
 
             Using New DialogAnswers(Sub(dialog)
@@ -179,7 +181,7 @@ Public Class OrderGridTests
 
             Using New DialogAnswers With {.AnswerYes = True}
                 PressKey(form, Keys.F8)
-                Assert.Equal(2, CInt(data.Rows(src)("order_quantity15")))
+                Assert.Equal(3, CInt(data.Rows(src)("order_quantity15")))
                 PressKey(form, Keys.F10)
                 Assert.True(IsDBNull(data.Rows(src)("order_quantity15")))
                 data.Rows(src)("order_quantity15") = 5
@@ -284,7 +286,10 @@ Public Class AIOrderGridTests
 
     <Fact>
     Public Sub F7ShowsTheSalesOfTheDaysInTheHeadersAndF11TheDefaultWeeks()
+        ' the apple's class 01 gives the interval it lacks
+        DBUtil.ExecuteNonQuery("update m_item set interval_type = null; insert into m_kbn_name (kbn_code, name_code, name, value2) values ('005', '01', '果物', '2')")
         Using form As AIOrder.AO1011T2 = OpenGrid()
+            Assert.Equal(2L, AppleItem(form)("interval_type"))
             Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
             F7PicksTheDay(form, Today.AddDays(-15))
             Assert.StartsWith(Today.AddDays(-15).ToString("M/dd"), grid.HeaderColumns(13).Headers(0).Text)
