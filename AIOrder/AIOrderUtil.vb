@@ -54,7 +54,7 @@ Public Class AIOrderUtil
         ' Purging is relative to today, not to orderDate, so recalculating an old date can leave
         ' rows that are themselves older than a week.
         sql = "delete from t_ai_order where order_date < {0}"
-        sql = String.Format(sql, DBUtil.Q(CStr(Date.Today.AddDays(-7).ToString("yyyy-MM-dd"))))
+        sql = String.Format(sql, DBUtil.Q(Date.Today.AddDays(-7).ToString("yyyy-MM-dd")))
         db.TransExecuteNonQuery(sql)
 
         Dim condition As String = String.Empty
@@ -70,7 +70,7 @@ Public Class AIOrderUtil
 
         ' Must run before the loop: it adds set-item movements into the in-memory source rows, and
         ' prevRemaining below reads those sums.
-        SammarySetItem(db, sourceTable, orderDate, breakDate)
+        SummarizeSetItem(db, sourceTable, orderDate, breakDate)
 
         Dim done As Integer = 0
 
@@ -286,7 +286,7 @@ Public Class AIOrderUtil
 
                 If ttlSellDays > 0 Then
                     ' period_total spans all 14 days and already includes set-item sales added by
-                    ' SammarySetItem.
+                    ' SummarizeSetItem.
                     averageBase = srcRow("period_total") / ttlSellDays
 
                     If upperCutDays > 0 Then
@@ -542,7 +542,7 @@ Public Class AIOrderUtil
     ''' quantity and added to the matching component item rows. Rows are matched on both jan_code
     ''' and eos_code by a nested scan of both tables.
     ''' </summary>
-    Private Shared Sub SammarySetItem(db As DBUtil, sourceTable As DataTable, orderDate As DateTime, operationStart As DateTime)
+    Private Shared Sub SummarizeSetItem(db As DBUtil, sourceTable As DataTable, orderDate As DateTime, operationStart As DateTime)
         Dim sql As String = CreateSetItemSQL(orderDate, operationStart)
 
         Dim setItem As DataTable = db.TransExecuteQuery(sql)

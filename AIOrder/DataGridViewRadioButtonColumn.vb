@@ -57,10 +57,10 @@ Public Class DataGridViewRadioButtonCell
     End Function
 
     Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
-        Return _val(value)
+        Return IsChecked(value)
     End Function
 
-    Private Shared Function _val(ByVal v As Object) As Boolean
+    Private Shared Function IsChecked(ByVal v As Object) As Boolean
         Try
             Return Not IsDBNull(v) AndAlso Not IsNothing(v) AndAlso Convert.ToBoolean(v)
         Catch ex As Exception
@@ -88,8 +88,7 @@ Public Class DataGridViewRadioButtonCell
             Dim r As New Rectangle(New Point(CInt(cellBounds.Left + (cellBounds.Width - RADIO_SIZE) / 2), _
                                              CInt(cellBounds.Top + (cellBounds.Height - RADIO_SIZE) / 2)), _
                                    New Size(RADIO_SIZE, RADIO_SIZE))
-            Dim dbrv As Boolean = _val(value)
-            ControlPaint.DrawRadioButton(graphics, r, If(dbrv, ButtonState.Checked, ButtonState.Inactive))
+            ControlPaint.DrawRadioButton(graphics, r, If(IsChecked(value), ButtonState.Checked, ButtonState.Inactive))
         End If
     End Sub
 
@@ -97,7 +96,7 @@ Public Class DataGridViewRadioButtonCell
         MyBase.OnKeyPress(e, rowIndex)
 
         If Not Me.ReadOnly AndAlso e.KeyChar = " "c Then
-            updateValues(Me.DataGridView.CurrentCell.ColumnIndex, rowIndex)
+            UpdateValues(Me.DataGridView.CurrentCell.ColumnIndex, rowIndex)
         End If
     End Sub
 
@@ -105,11 +104,11 @@ Public Class DataGridViewRadioButtonCell
         MyBase.OnClick(e)
 
         If Not Me.ReadOnly Then
-            updateValues(e.ColumnIndex, e.RowIndex)
+            UpdateValues(e.ColumnIndex, e.RowIndex)
         End If
     End Sub
 
-    Private Sub updateValues(ByVal columnIndex As Integer, ByVal rowIndex As Integer)
+    Private Sub UpdateValues(ByVal columnIndex As Integer, ByVal rowIndex As Integer)
         Dim cdraClicked As DataGridViewRadioButtonColumn = TryCast(Me.DataGridView.Columns(columnIndex), DataGridViewRadioButtonColumn)
 
         For Each col As DataGridViewColumn In Me.DataGridView.Columns
@@ -118,7 +117,7 @@ Public Class DataGridViewRadioButtonCell
                 If cdraEach.GroupName = cdraClicked.GroupName Then
                     Dim cellEach As DataGridViewCell = Me.DataGridView.Rows(rowIndex).Cells(col.Index)
                     Dim bval As Boolean = cdraEach.Index = cdraClicked.Index
-                    If _val(cellEach.Value) <> bval Then
+                    If IsChecked(cellEach.Value) <> bval Then
                         cellEach.Value = bval
                         Dim dgvcea As New DataGridViewCellEventArgs(col.Index, rowIndex)
                         Me.RaiseCellValueChanged(dgvcea)
