@@ -120,20 +120,20 @@ Public Class PsGridView
         Dim lastTierNumber As Integer = _fieldColumns(0).Fields.Count - 1
         ' For each tier, holds how many following columns are still covered by a ColSpan cell to
         ' their left. It is rebuilt for every data row.
-        Dim rowSpanCount As Dictionary(Of Integer, Integer)
+        Dim colSpanCount As Dictionary(Of Integer, Integer)
         ' ToTable copies the view, so i follows the view's sort and filter order.
         Dim dt As DataTable = DataSource.ToTable
         For i As Integer = 0 To dt.Rows.Count - 1
             x = 0
             '左から右
-            rowSpanCount = New Dictionary(Of Integer, Integer)
+            colSpanCount = New Dictionary(Of Integer, Integer)
             For m As Integer = 0 To _fieldColumns(0).Fields.Count - 1
-                rowSpanCount.Add(m, 0)
+                colSpanCount.Add(m, 0)
             Next
             For ColumnIndex As Integer = 0 To lastColumnNumber
                 For TierIndex As Integer = 0 To lastTierNumber
-                    If rowSpanCount.Item(TierIndex) > 0 Then
-                        rowSpanCount.Item(TierIndex) -= 1
+                    If colSpanCount.Item(TierIndex) > 0 Then
+                        colSpanCount.Item(TierIndex) -= 1
                         Continue For
                     End If
 
@@ -145,7 +145,7 @@ Public Class PsGridView
                         For spanColumnLoopIndex As Integer = ColumnIndex + 1 To ColumnIndex + FieldColumns(ColumnIndex).Fields(TierIndex).ColSpan - 1
                             spanColumnWidth += HeaderColumns(spanColumnLoopIndex).Width
                         Next
-                        rowSpanCount.Item(TierIndex) = FieldColumns(ColumnIndex).Fields(TierIndex).ColSpan - 1
+                        colSpanCount.Item(TierIndex) = FieldColumns(ColumnIndex).Fields(TierIndex).ColSpan - 1
                     End If
                     If FieldColumns(ColumnIndex).Fields(TierIndex).RowSpan > 0 Then
                         ' A RowSpan of 3 adds 60 pixels, giving a 90 pixel cell; the tiers it
@@ -258,17 +258,17 @@ Public Class PsGridView
         ' X座標
         x = 0
         ' The header is drawn after the body so it paints over rows scrolled up beneath it.
-        rowSpanCount = New Dictionary(Of Integer, Integer)
+        colSpanCount = New Dictionary(Of Integer, Integer)
         For m As Integer = 0 To _headerColumns(0).Headers.Count - 1
-            rowSpanCount.Add(m, 0)
+            colSpanCount.Add(m, 0)
         Next
         '左から右
         lastColumnNumber = _headerColumns.Count - 1
         lastTierNumber = _headerColumns(0).Headers.Count - 1
         For ColumnIndex As Integer = 0 To lastColumnNumber
             For TierIndex As Integer = 0 To lastTierNumber
-                If rowSpanCount.Item(TierIndex) > 0 Then
-                    rowSpanCount.Item(TierIndex) -= 1
+                If colSpanCount.Item(TierIndex) > 0 Then
+                    colSpanCount.Item(TierIndex) -= 1
                     Continue For
                 End If
                 Dim spanColumnWidth As Integer = 0
@@ -277,7 +277,7 @@ Public Class PsGridView
                     For spanColumnLoopIndex As Integer = ColumnIndex + 1 To ColumnIndex + (HeaderColumns(ColumnIndex).Headers(TierIndex).ColSpan) - 1
                         spanColumnWidth += HeaderColumns(spanColumnLoopIndex).Width
                     Next
-                    rowSpanCount.Item(TierIndex) = HeaderColumns(ColumnIndex).Headers(TierIndex).ColSpan - 1
+                    colSpanCount.Item(TierIndex) = HeaderColumns(ColumnIndex).Headers(TierIndex).ColSpan - 1
                 End If
                 If HeaderColumns(ColumnIndex).Headers(TierIndex).RowSpan > 0 Then
                     spanTierHeight = 30 * (HeaderColumns(ColumnIndex).Headers(TierIndex).RowSpan - 1)
@@ -490,26 +490,26 @@ Public Class PsGridView
         Dim rowIndex As Integer = Integer.MinValue
         Dim columnIndex As Integer = Integer.MinValue
         Dim tierIndex As Integer = Integer.MinValue
-        Dim bufX As Integer = 0
-        Dim bufY As Integer = _headerColumns(0).Headers.Count * 30
+        Dim columnLeft As Integer = 0
+        Dim rowTop As Integer = _headerColumns(0).Headers.Count * 30
         Dim dt As DataTable = DataSource.ToTable
         For i As Integer = 0 To _headerColumns.Count - 1
             Dim hc As HeaderColumn = _headerColumns(i)
             ' Both bounds are inclusive, so a click on a column border picks the left column.
-            If hsbTableData.Value + e.X >= bufX AndAlso hsbTableData.Value + e.X <= bufX + hc.Width Then
+            If hsbTableData.Value + e.X >= columnLeft AndAlso hsbTableData.Value + e.X <= columnLeft + hc.Width Then
                 columnIndex = i
                 Exit For
             Else
-                bufX += hc.Width
+                columnLeft += hc.Width
             End If
         Next
         For i As Integer = 0 To dt.Rows.Count - 1
             For tier As Integer = 0 To _fieldColumns(0).Fields.Count - 1
-                ' bufY stays at the row's top here. As tier rises the upper bound grows by 30, so
+                ' rowTop stays at the row's top here. As tier rises the upper bound grows by 30, so
                 ' the first match is the tier that contains the click.
-                If vsbTableData.Value + e.Y >= bufY AndAlso vsbTableData.Value + e.Y <= bufY + (tier * 30) + 30 Then
+                If vsbTableData.Value + e.Y >= rowTop AndAlso vsbTableData.Value + e.Y <= rowTop + (tier * 30) + 30 Then
                     tierIndex = tier
-                    bufY += tier * 30
+                    rowTop += tier * 30
                     Exit For
                 End If
             Next
@@ -517,7 +517,7 @@ Public Class PsGridView
                 rowIndex = i
                 Exit For
             End If
-            bufY += _fieldColumns(0).Fields.Count * 30
+            rowTop += _fieldColumns(0).Fields.Count * 30
         Next
         If columnIndex > Integer.MinValue AndAlso tierIndex > Integer.MinValue Then
             ' The editor is opened first, so Click handlers already see it. Click is raised for
