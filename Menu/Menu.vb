@@ -46,7 +46,7 @@ Public Class Menu
             _menus = New Dictionary(Of Integer, MenuDefine)()
 
             ' メイン メニューを表示
-            LoadMenuXml("main")
+            LoadMenuXml(Constants.MenuIdMainMenu)
 
             ' 作業用 DLL コピー
             CopyRuntime()
@@ -98,24 +98,24 @@ Public Class Menu
         ' so does a duplicate id within one file.
         For Each menuNode As XmlNode In menuNodes
             Dim menuDefine As New MenuDefine
-            Dim podNodes As XmlNodeList = menuNode.ChildNodes
+            Dim itemNodes As XmlNodeList = menuNode.ChildNodes
 
             ' Unknown child elements are ignored. Elements that are absent leave their MenuDefine
             ' field unset.
-            For Each pod As XmlNode In podNodes
+            For Each itemNode As XmlNode In itemNodes
                 ' 属性を設定
-                Select Case pod.Name
+                Select Case itemNode.Name
                     Case "text"
                         ' \n は改行へ置換
-                        menuDefine.Text = pod.InnerText.Replace("\n", vbCrLf)
+                        menuDefine.Text = itemNode.InnerText.Replace("\n", vbCrLf)
                     Case "program"
-                        menuDefine.Program = pod.InnerText
+                        menuDefine.Program = itemNode.InnerText
                     Case "arguments"
-                        menuDefine.Arguments = pod.InnerText
+                        menuDefine.Arguments = itemNode.InnerText
                     Case "submenu"
-                        menuDefine.SubMenu = pod.InnerText
+                        menuDefine.SubMenu = itemNode.InnerText
                     Case "special-command"
-                        menuDefine.SpecialCommand = pod.InnerText
+                        menuDefine.SpecialCommand = itemNode.InnerText
                 End Select
             Next
 
@@ -124,14 +124,14 @@ Public Class Menu
         Next
 
         ' メイン メニューでない場合は戻るボタンを追加
-        If Not menuName = "main" Then
+        If Not menuName = Constants.MenuIdMainMenu Then
             ' The back button always takes slot 12 and replaces any id 12 defined in the submenu
             ' file. Only the exact name "main" goes without it.
             Dim menuDefine As New MenuDefine
             menuDefine.Text = "戻る"
             menuDefine.Program = String.Empty
             menuDefine.Arguments = String.Empty
-            menuDefine.SubMenu = "main"
+            menuDefine.SubMenu = Constants.MenuIdMainMenu
 
             ' ディクショナリへ追加
             If _menus.ContainsKey(12) Then
@@ -206,7 +206,7 @@ Public Class Menu
                         ' 特殊コマンド実行
                         Select Case _menus(i).SpecialCommand
                             ' Other command names do nothing.
-                            Case "WeatherSettings"
+                            Case Constants.SpecialCommandWeatherSettings
                                 ' 天気予報設定
                                 Dim ws As New WeatherSettings()
                                 ws.ShowDialog()
@@ -235,7 +235,7 @@ Public Class Menu
             ' パスワード正解ならば、 se.xml をロード
             If ipw.ShowDialog() = DialogResult.OK Then
                 ' "se" is not "main", so the admin menu gets a back button in slot 12.
-                LoadMenuXml("se")
+                LoadMenuXml(Constants.MenuIdSEMenu)
             End If
             ipw.Dispose()
         Catch ex As Exception
@@ -276,12 +276,10 @@ Public Class Menu
             ' フィールドを取得
             Dim fields As List(Of FieldDefine) = tableDefines(tableName).Fields
             Dim fieldDefineSqls As New List(Of String)
-            Dim indexes As New List(Of String)
             Dim primaryKeys As New List(Of String)
             Dim uniqueKeys As New List(Of String)
             Dim primaryKeySql As String = String.Empty
             Dim uniqueKeySql As String = String.Empty
-            Dim dataExtractSqls As New List(Of String)
 
             ' フィールドSQLを作成
             For Each field As FieldDefine In fields
@@ -370,12 +368,10 @@ Public Class Menu
                 ' definition and are not rebuilt.
                 dataTable = dbu.TransExecuteQuery(String.Format("SELECT * FROM {0} LIMIT 1", tableName))
                 Dim alterFlag As Boolean = False
-                Dim tableDefine As List(Of FieldDefine) = tableDefines(tableName).Fields
-                Dim oldFieldNames As New List(Of String)
+                Dim definedFields As List(Of FieldDefine) = tableDefines(tableName).Fields
 
                 ' 新テーブル定義にある項目がない場合は作り変え
-                For Each field As FieldDefine In tableDefine
-                    oldFieldNames.Add(field.FieldName)
+                For Each field As FieldDefine In definedFields
                     If Not dataTable.Columns.Contains(field.FieldName) Then
                         alterFlag = True
                         ' 速度低下した感じがしたら進捗ダイアログ表示
@@ -388,16 +384,16 @@ Public Class Menu
 
                 ' 新テーブルに無い項目がある場合は
                 For Each oldField As DataColumn In dataTable.Columns
-                    Dim foundUp As Boolean = False
+                    Dim found As Boolean = False
                     ' oldフィールドが新テーブルで定義されているかを確認
-                    For Each newField As FieldDefine In tableDefine
+                    For Each newField As FieldDefine In definedFields
                         If newField.FieldName = oldField.ColumnName Then
-                            foundUp = True
+                            found = True
                         End If
                     Next
 
                     ' 定義されていない場合
-                    If Not foundUp Then
+                    If Not found Then
                         alterFlag = True
                         ' 速度低下した感じがしたら進捗ダイアログ表示
                         If progress Is Nothing Then
