@@ -738,9 +738,9 @@ Public Class AIOrderUtil
         DBUtil.Q(orderDate.AddDays(-1).ToString("yyyyMMdd")),
         DBUtil.Q(orderDate.ToString("yyyy-MM-dd")),
         DBUtil.Q(orderDate.ToString("yyyyMMdd")),
-        DBUtil.Q("001"),
-        DBUtil.Q("004"),
-        DBUtil.Q("005"),
+        DBUtil.Q(Constants.KbnCodeCustomerMaster),
+        DBUtil.Q(Constants.KbnCodeOrderBumonMaster),
+        DBUtil.Q(Constants.KbnCodeOrderClassMaster),
         DBUtil.Q(operationStart.ToString("yyyyMMdd")),
         DBUtil.Q(operationStart.ToString("yyyy-MM-dd")),
         condition)
@@ -802,9 +802,9 @@ Public Class AIOrderUtil
         DBUtil.Q(orderDate.AddDays(-1).ToString("yyyyMMdd")),
         DBUtil.Q(orderDate.ToString("yyyy-MM-dd")),
         DBUtil.Q(orderDate.ToString("yyyyMMdd")),
-        DBUtil.Q("001"),
-        DBUtil.Q("004"),
-        DBUtil.Q("005"),
+        DBUtil.Q(Constants.KbnCodeCustomerMaster),
+        DBUtil.Q(Constants.KbnCodeOrderBumonMaster),
+        DBUtil.Q(Constants.KbnCodeOrderClassMaster),
         DBUtil.Q(operationStart.ToString("yyyyMMdd")),
         DBUtil.Q(operationStart.ToString("yyyy-MM-dd")))
     End Function
