@@ -97,7 +97,7 @@ Public Class AO1011B
             End If
             If Not IsDBNull(dt.Rows(0)("order_adjust_rate")) Then
                 ' Shown with one decimal, so 1.5 stays "1.5" and 2 shows as "2.0".
-                txtOrderAdjustRate.Text = CStr(Double.Parse(CStr(dt.Rows(0)("order_adjust_rate"))).ToString("0.0"))
+                txtOrderAdjustRate.Text = Double.Parse(CStr(dt.Rows(0)("order_adjust_rate"))).ToString("0.0")
             Else
                 txtOrderAdjustRate.Text = String.Empty
             End If
@@ -217,7 +217,7 @@ Public Class AO1011B
         Dim dataList As New DropDownListDataList
 
         Dim dt As DataTable = Nothing
-        dt = DBUtil.ExecuteQuery(String.Format("select name_code, name from m_kbn_name where kbn_code = {0} order by name_code", DBUtil.Q("004")))
+        dt = DBUtil.ExecuteQuery(String.Format("select name_code, name from m_kbn_name where kbn_code = {0} order by name_code", DBUtil.Q(Constants.KbnCodeOrderBumonMaster)))
         For Each dr As DataRow In dt.Rows
             Dim item As New DropDownListData
             item.Key = dr("name_code")
@@ -249,7 +249,7 @@ Public Class AO1011B
     ''' </summary>
     Private Sub txtSellerCode_Validated(sender As Object, e As EventArgs) Handles txtSellerCode.Validated
         Dim dt As DataTable = Nothing
-        dt = DBUtil.ExecuteQuery(String.Format("select name, value5 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("001"), DBUtil.Q(txtSellerCode.Text)))
+        dt = DBUtil.ExecuteQuery(String.Format("select name, value5 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q(Constants.KbnCodeCustomerMaster), DBUtil.Q(txtSellerCode.Text)))
         If dt.Rows.Count > 0 Then
             lblSellerName.Text = CStr(dt.Rows(0)("name"))
             If Not IsDBNull(dt.Rows(0)("value5")) Then
@@ -292,7 +292,7 @@ Public Class AO1011B
                 chkPauseOrder.Checked = False
             End If
             If Not IsDBNull(dt.Rows(0)("order_adjust_rate")) Then
-                txtOrderAdjustRate.Text = CStr(Double.Parse(CStr(dt.Rows(0)("order_adjust_rate"))).ToString("0.0"))
+                txtOrderAdjustRate.Text = Double.Parse(CStr(dt.Rows(0)("order_adjust_rate"))).ToString("0.0")
             Else
                 txtOrderAdjustRate.Text = String.Empty
             End If

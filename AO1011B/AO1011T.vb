@@ -96,7 +96,7 @@ Public Class AO1011T
             _operationStart = Date.MinValue
         End If
 
-        Dim bumon As DataTable = DBUtil.ExecuteQuery(String.Format("select name_code, name from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("004"), DBUtil.Q(_bumonCode)))
+        Dim bumon As DataTable = DBUtil.ExecuteQuery(String.Format("select name_code, name from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q(Constants.KbnCodeOrderBumonMaster), DBUtil.Q(_bumonCode)))
         ' When no department row is found, the label keeps its designer text.
         If bumon.Rows.Count > 0 Then
             lblBumon.Text = String.Format("部門: {0} {1}", bumon.Rows(0)("name_code"), bumon.Rows(0)("name"))
@@ -584,7 +584,7 @@ Public Class AO1011T
 
             If tier = 0 Then '売上の場合
 
-                Dim dlg = New ChoiceDiary("007")
+                Dim dlg = New ChoiceDiary(Constants.KbnCodeSalesQuantityDiaryMaster)
                 If dr(String.Format("sell_quantity_diary{0}_code", column + 7)) IsNot DBNull.Value Then
                     dlg.DiaryContentKey = dr(String.Format("sell_quantity_diary{0}_code", column + 7))
                 End If
@@ -597,7 +597,7 @@ Public Class AO1011T
                         dr(String.Format("sell_quantity_diary{0}_fore_color", column + 7)) = DBNull.Value
                     Else
                         dr(String.Format("sell_quantity_diary{0}_code", column + 7)) = dlg.DiaryContentKey
-                        tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("007"), DBUtil.Q(dlg.DiaryContentKey)))
+                        tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q(Constants.KbnCodeSalesQuantityDiaryMaster), DBUtil.Q(dlg.DiaryContentKey)))
                         ' If the code has no master row, the code is stored and the previous name
                         ' and colors are kept.
                         If tmp.Rows.Count > 0 Then
@@ -611,7 +611,7 @@ Public Class AO1011T
 
             ElseIf tier = 1 Then '入荷の場合
 
-                Dim dlg = New ChoiceDiary("008")
+                Dim dlg = New ChoiceDiary(Constants.KbnCodeArriveQuantityDiaryMaster)
                 If dr(String.Format("arrive_quantity_diary{0}_code", column + 7)) IsNot DBNull.Value Then
                     dlg.DiaryContentKey = dr(String.Format("arrive_quantity_diary{0}_code", column + 7))
                 End If
@@ -623,7 +623,7 @@ Public Class AO1011T
                         dr(String.Format("arrive_quantity_diary{0}_fore_color", column + 7)) = DBNull.Value
                     Else
                         dr(String.Format("arrive_quantity_diary{0}_code", column + 7)) = dlg.DiaryContentKey
-                        tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("008"), DBUtil.Q(dlg.DiaryContentKey)))
+                        tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q(Constants.KbnCodeArriveQuantityDiaryMaster), DBUtil.Q(dlg.DiaryContentKey)))
                         If tmp.Rows.Count > 0 Then
                             dr(String.Format("arrive_quantity_diary{0}_name", column + 7)) = tmp.Rows(0)("name")
                             dr(String.Format("arrive_quantity_diary{0}_back_color", column + 7)) = tmp.Rows(0)("value1")
@@ -635,7 +635,7 @@ Public Class AO1011T
 
             ElseIf tier = 2 Then '発注の場合
 
-                Dim dlg = New ChoiceDiary("009")
+                Dim dlg = New ChoiceDiary(Constants.KbnCodeOrderQuantityDiaryMaster)
                 If dr(String.Format("order_quantity_diary{0}_code", column + 7)) IsNot DBNull.Value Then
                     dlg.DiaryContentKey = dr(String.Format("order_quantity_diary{0}_code", column + 7))
                 End If
@@ -647,7 +647,7 @@ Public Class AO1011T
                         dr(String.Format("order_quantity_diary{0}_fore_color", column + 7)) = DBNull.Value
                     Else
                         dr(String.Format("order_quantity_diary{0}_code", column + 7)) = dlg.DiaryContentKey
-                        tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("009"), DBUtil.Q(dlg.DiaryContentKey)))
+                        tmp = DBUtil.ExecuteQuery(String.Format("select name, value1, value2 from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q(Constants.KbnCodeOrderQuantityDiaryMaster), DBUtil.Q(dlg.DiaryContentKey)))
                         If tmp.Rows.Count > 0 Then
                             dr(String.Format("order_quantity_diary{0}_name", column + 7)) = tmp.Rows(0)("name")
                             dr(String.Format("order_quantity_diary{0}_back_color", column + 7)) = tmp.Rows(0)("value1")
@@ -927,7 +927,7 @@ Public Class AO1011T
         ' 15 and column 18 becomes suffix 21.
         Dim colOffset As Integer = 3 '列補正数
         Dim col As Integer = column + colOffset
-        Dim col2 As Integer
+        Dim arriveCol As Integer
 
         Dim dr As DataRow = _tableData.Rows(sourceRow)
 
@@ -960,16 +960,16 @@ Public Class AO1011T
             OrderAdjustRate = 1
         End If
 
-        Dim whole_stock_prev_day As Integer
-        Dim avg_sell_quantity As Double
+        Dim stockPrevDay As Integer
+        Dim averageSellQuantity As Double
         Dim cnt As Integer
 
         ' Stock at the start of the target day is the snapshot moved forward by the sums. For
         ' example, stock 20 - waste 1 - transfer 2 + arrivals 12 - sales 15 gives 14.
         If dr("prev_stock_quantity") IsNot DBNull.Value Then
-            whole_stock_prev_day = dr("prev_stock_quantity") - dr("haiki_sum" & col) - dr("transfer_sum" & col) + dr("arrive_sum" & col) - dr("sell_sum" & col)
+            stockPrevDay = dr("prev_stock_quantity") - dr("haiki_sum" & col) - dr("transfer_sum" & col) + dr("arrive_sum" & col) - dr("sell_sum" & col)
         Else
-            whole_stock_prev_day = -1
+            stockPrevDay = -1
         End If
 
         cnt = 0
@@ -983,17 +983,17 @@ Public Class AO1011T
         Next
 
         If cnt > 0 Then
-            avg_sell_quantity = dr("period_total") / cnt
+            averageSellQuantity = dr("period_total") / cnt
         Else
             ' With no sales on any of the seven days, the average is 0 rather than a division
             ' by zero.
-            avg_sell_quantity = 0
+            averageSellQuantity = 0
         End If
 
         ' True means an order is still to be calculated. Every check below can only set it to
         ' False, so their order does not change the outcome.
-        Dim loop_end As Boolean = True
-        Dim calculated_quantity As Integer = 0
+        Dim calculate As Boolean = True
+        Dim calculatedQuantity As Integer = 0
 
         Dim quantityPerOrderUnit As Integer = dr("quantity_per_order_unit")
         Dim janCode As String = dr("jan_code")
@@ -1010,46 +1010,46 @@ Public Class AO1011T
         End If
 
         If pauseOrderFlg <> 0 Then
-            loop_end = False
+            calculate = False
         End If
 
-        If loop_end AndAlso dr("stop_order_flg") IsNot DBNull.Value AndAlso dr("stop_order_flg") > 0 Then
-            loop_end = False
+        If calculate AndAlso dr("stop_order_flg") IsNot DBNull.Value AndAlso dr("stop_order_flg") > 0 Then
+            calculate = False
         End If
 
-        If loop_end Then
+        If calculate Then
             ' For interval type 1, the item is skipped while fewer than interval_value days have
             ' passed since last_order_date. For example, with an interval of 3 and a last order 2
             ' days ago, the item is skipped.
             If dr("interval_type") = 1 Then
                 If dr("last_order_date") IsNot DBNull.Value Then
-                    Dim lastOrder_date As Date = Date.ParseExact(dr("last_order_date"), "yyyy-MM-dd", Nothing)
-                    If _orderDate.Subtract(lastOrder_date).TotalDays < dr("interval_value") Then
-                        loop_end = False
+                    Dim lastOrderDate As Date = Date.ParseExact(dr("last_order_date"), "yyyy-MM-dd", Nothing)
+                    If _orderDate.Subtract(lastOrderDate).TotalDays < dr("interval_value") Then
+                        calculate = False
                     End If
                 End If
             ElseIf dr("interval_type") = 2 AndAlso (dr("interval_value") And 2 ^ _orderDate.DayOfWeek) = 0 Then
                 ' For interval type 2, interval_value is a weekday bitmask with bit 2^DayOfWeek,
                 ' where Sunday is 1. For example, 18 = 2 + 16 allows Monday and Thursday, and an
                 ' order date on any other weekday is skipped.
-                loop_end = False
+                calculate = False
             End If
         End If
 
         ' The coverage check below only applies when stock plus arrivals exceeds 1 and covers at
         ' least one day's rounded average. Lower stock goes straight to the quantity calculation.
-        If loop_end AndAlso
-           whole_stock_prev_day + arriveQuantity > 1 AndAlso
-           whole_stock_prev_day + arriveQuantity >= Util.CeilingZero(avg_sell_quantity) Then
+        If calculate AndAlso
+           stockPrevDay + arriveQuantity > 1 AndAlso
+           stockPrevDay + arriveQuantity >= Util.CeilingZero(averageSellQuantity) Then
 
-            ' chk_days is the number of days until the next allowed order, so stock only has to
+            ' checkDays is the number of days until the next allowed order, so stock only has to
             ' last that long. It stays 1 when no interval rule applies.
-            Dim chk_days As Integer = 1
+            Dim checkDays As Integer = 1
             If dr("interval_type") = 1 Then
                 If dr("last_order_date") IsNot DBNull.Value Then
-                    Dim lastOrder_date As Date = Date.ParseExact(dr("last_order_date"), "yyyy-MM-dd", Nothing)
+                    Dim lastOrderDate As Date = Date.ParseExact(dr("last_order_date"), "yyyy-MM-dd", Nothing)
                     ' For example, a last order 2 days ago with interval 5 gives 5 - 2 = 3 days.
-                    chk_days = lastOrder_date.AddDays(dr("interval_value")).Subtract(_orderDate).TotalDays
+                    checkDays = lastOrderDate.AddDays(dr("interval_value")).Subtract(_orderDate).TotalDays
                 End If
             ElseIf dr("interval_type") = 2 And Not dr("interval_value") = 0 Then
                 Dim w As DayOfWeek
@@ -1058,10 +1058,10 @@ Public Class AO1011T
                 Else
                     w = DayOfWeek.Sunday
                 End If
-                chk_days = 1
+                checkDays = 1
                 ' The loop walks forward from tomorrow to the next weekday whose bit is set,
                 ' wrapping from Saturday to Sunday. For example, bitmask 18 on a Monday passes
-                ' Tuesday and Wednesday and stops on Thursday with chk_days 3. The interval_value
+                ' Tuesday and Wednesday and stops on Thursday with checkDays 3. The interval_value
                 ' = 0 exclusion above is what keeps this loop finite.
                 Do Until Not (dr("interval_value") And 2 ^ w) = 0
                     If w <> DayOfWeek.Saturday Then
@@ -1069,34 +1069,34 @@ Public Class AO1011T
                     Else
                         w = DayOfWeek.Sunday
                     End If
-                    chk_days += 1
+                    checkDays += 1
                 Loop
             End If
 
-            ' If current stock already covers the rounded average times chk_days, no order is
+            ' If current stock already covers the rounded average times checkDays, no order is
             ' placed. For example, coverage 10 against an average of 3 over 3 days (9) is skipped.
-            If whole_stock_prev_day + arriveQuantity >= Util.CeilingZero(avg_sell_quantity) * chk_days Then
-                loop_end = False
+            If stockPrevDay + arriveQuantity >= Util.CeilingZero(averageSellQuantity) * checkDays Then
+                calculate = False
             End If
         End If
 
-        If whole_stock_prev_day < 0 Then
-            loop_end = False
+        If stockPrevDay < 0 Then
+            calculate = False
         End If
 
-        If loop_end Then
+        If calculate Then
             ' Targets are tried in a fixed order: shelf maximum, then required stock days, then
             ' the order interval. Only the first one present is used.
             If dr("shelf_max_quantity") IsNot DBNull.Value Then
                 ' For example, shelf max 24, stock 5, arrivals 3 and unit 6 give 16 / 6 ≈ 2.67
                 ' before Util.CeilingZero.
-                calculated_quantity = Util.CeilingZero((dr("shelf_max_quantity") - whole_stock_prev_day - arriveQuantity) / quantityPerOrderUnit)
+                calculatedQuantity = Util.CeilingZero((dr("shelf_max_quantity") - stockPrevDay - arriveQuantity) / quantityPerOrderUnit)
             ElseIf dr("require_stock") IsNot DBNull.Value Then
                 ' require_stock is a number of days of average sales to hold. For example, average
                 ' 3 × 4 days = 12 target pieces before subtracting stock.
-                calculated_quantity = Util.CeilingZero((avg_sell_quantity * dr("require_stock") - whole_stock_prev_day - arriveQuantity) / quantityPerOrderUnit)
+                calculatedQuantity = Util.CeilingZero((averageSellQuantity * dr("require_stock") - stockPrevDay - arriveQuantity) / quantityPerOrderUnit)
             ElseIf dr("interval_type") = 1 Then
-                calculated_quantity = Util.CeilingZero((avg_sell_quantity * dr("interval_value") - whole_stock_prev_day - arriveQuantity) / quantityPerOrderUnit)
+                calculatedQuantity = Util.CeilingZero((averageSellQuantity * dr("interval_value") - stockPrevDay - arriveQuantity) / quantityPerOrderUnit)
             ElseIf dr("interval_type") = 2 Then
                 ' Each allowed weekday is added twice, in this week and next, so the gap that
                 ' wraps from Saturday back to the first allowed day is also measured.
@@ -1108,35 +1108,35 @@ Public Class AO1011T
                     End If
                 Next
 
-                Dim cnt_max As Integer = 0
+                Dim maxGap As Integer = 0
                 Dim prevDay As Integer = -1
-                ' cnt_max is the widest gap between allowed order days. For example, Monday and
-                ' Thursday give the set {1, 4, 8, 11} with gaps 3, 4 and 3, so cnt_max is 4. A
+                ' maxGap is the widest gap between allowed order days. For example, Monday and
+                ' Thursday give the set {1, 4, 8, 11} with gaps 3, 4 and 3, so maxGap is 4. A
                 ' single weekday gives 7.
                 For Each d As Integer In orderDays
-                    If prevDay >= 0 AndAlso d - prevDay > cnt_max Then
-                        cnt_max = d - prevDay
+                    If prevDay >= 0 AndAlso d - prevDay > maxGap Then
+                        maxGap = d - prevDay
                     End If
                     prevDay = d
                 Next
 
-                ' With no bit set, cnt_max stays 0 and no quantity is produced.
-                If cnt_max > 0 Then
-                    calculated_quantity = Util.CeilingZero((avg_sell_quantity * cnt_max - whole_stock_prev_day - arriveQuantity) / quantityPerOrderUnit)
+                ' With no bit set, maxGap stays 0 and no quantity is produced.
+                If maxGap > 0 Then
+                    calculatedQuantity = Util.CeilingZero((averageSellQuantity * maxGap - stockPrevDay - arriveQuantity) / quantityPerOrderUnit)
                 End If
             End If
 
             ' Assigning the Double product to an Integer rounds half to even. For example, 3 × 1.5
             ' = 4.5 becomes 4, while 5 × 1.5 = 7.5 becomes 8.
-            calculated_quantity = calculated_quantity * OrderAdjustRate
+            calculatedQuantity = calculatedQuantity * OrderAdjustRate
 
             ' A zero or negative result leaves the order cell unchanged, so an earlier value stays
             ' in place.
-            If calculated_quantity > 0 Then
+            If calculatedQuantity > 0 Then
                 If dr("quantity_in_box") Is DBNull.Value Then
-                    dr("order_quantity" & col) = calculated_quantity
-                ElseIf calculated_quantity > dr("quantity_in_box") Then
-                    dr("order_quantity" & col) = Util.RoundZero(calculated_quantity / dr("quantity_in_box")) * dr("quantity_in_box")
+                    dr("order_quantity" & col) = calculatedQuantity
+                ElseIf calculatedQuantity > dr("quantity_in_box") Then
+                    dr("order_quantity" & col) = Util.RoundZero(calculatedQuantity / dr("quantity_in_box")) * dr("quantity_in_box")
                 Else
                     ' A quantity up to one box becomes exactly one box. For example, 2 with a box
                     ' of 6 orders 6.
@@ -1145,14 +1145,14 @@ Public Class AO1011T
             End If
         End If
 
-        Dim cnt2 As Integer = _arriveDate.Subtract(_orderDate).Days
-        col2 = col + cnt2
-        If col2 <= 21 Then
-            If calculated_quantity > 0 Then
-                dr("arrive_quantity" & col2) = calculated_quantity * quantityPerOrderUnit
+        Dim leadDays As Integer = _arriveDate.Subtract(_orderDate).Days
+        arriveCol = col + leadDays
+        If arriveCol <= 21 Then
+            If calculatedQuantity > 0 Then
+                dr("arrive_quantity" & arriveCol) = calculatedQuantity * quantityPerOrderUnit
                 psgOrderList.ChangeData()
             Else
-                dr("arrive_quantity" & col2) = DBNull.Value
+                dr("arrive_quantity" & arriveCol) = DBNull.Value
                 psgOrderList.ChangeData()
             End If
         End If
@@ -1610,12 +1610,12 @@ Public Class AO1011T
                            , DBUtil.Q(_orderDate.AddDays(+4).ToString("yyyyMMdd")) _
                            , DBUtil.Q(_orderDate.AddDays(+5).ToString("yyyyMMdd")) _
                            , DBUtil.Q(_orderDate.AddDays(+6).ToString("yyyyMMdd")) _
-                           , DBUtil.Q("001") _
-                           , DBUtil.Q("004") _
-                           , DBUtil.Q("005") _
-                           , DBUtil.Q("007") _
-                           , DBUtil.Q("008") _
-                           , DBUtil.Q("009") _
+                           , DBUtil.Q(Constants.KbnCodeCustomerMaster) _
+                           , DBUtil.Q(Constants.KbnCodeOrderBumonMaster) _
+                           , DBUtil.Q(Constants.KbnCodeOrderClassMaster) _
+                           , DBUtil.Q(Constants.KbnCodeSalesQuantityDiaryMaster) _
+                           , DBUtil.Q(Constants.KbnCodeArriveQuantityDiaryMaster) _
+                           , DBUtil.Q(Constants.KbnCodeOrderQuantityDiaryMaster) _
                            , DBUtil.Q(_orderKbn) _
                            , DBUtil.Q(_bumonCode) _
                            , DBUtil.Q(_operationStart.ToString("yyyyMMdd")) _

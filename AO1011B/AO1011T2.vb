@@ -70,7 +70,7 @@ Public Class AO1011T2
         End If
 
         data = DBUtil.ExecuteQuery(String.Format("select name_code, name from m_kbn_name where kbn_code = {0} and name_code = {1}",
-                                                 DBUtil.Q("004"), DBUtil.Q(_bumonCode)))
+                                                 DBUtil.Q(Constants.KbnCodeOrderBumonMaster), DBUtil.Q(_bumonCode)))
         If data.Rows.Count > 0 Then
             Me.lblBumon.Text = String.Format("部門: {0} {1}",
                                                  data.Rows(0)!name_code,
@@ -390,12 +390,9 @@ Public Class AO1011T2
         Using tx As DBUtil = New DBUtil
             tx.BeginTransaction()
             For Each row As Object In _tableData.Rows
-                Dim janCode As String
-                janCode = row.item("jan_code")
-
-                Dim imove As Boolean
-                Dim k As String
-                Dim c As String
+                Dim recalculate As Boolean
+                Dim itemSets As String
+                Dim separator As String
                 If row.Item("stock_quantity").Equals(row.Item("stock_quantity_db")) AndAlso row.Item("require_stock").Equals(row.Item("require_stock_db")) AndAlso row.item("manual_order_quantity").Equals(row.item("manual_order_quantity_db")) Then
                     ' 注文数、要求在庫日数、手動発注数が変わっていない場合、発注データを更新する必要なし
                 Else
@@ -404,27 +401,27 @@ Public Class AO1011T2
                         sql = $"delete from t_order where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))} and order_date = {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))} and arrive_date = {DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd"))} and order_kbn = {DBUtil.Q(_orderKbn)}"
                         tx.TransExecuteNonQuery(sql)
                     Else
-                        Dim q As Integer
+                        Dim orderQuantity As Integer
                         If row.item("manual_order_quantity") IsNot DBNull.Value Then
-                            q = row.item("manual_order_quantity")
+                            orderQuantity = row.item("manual_order_quantity")
                         Else
-                            q = row.item("ai_order_quantity")
+                            orderQuantity = row.item("ai_order_quantity")
                         End If
                         sql = $"select 'X' from t_order where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))} and order_date = {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))} and arrive_date = {DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd"))} and order_kbn = {DBUtil.Q(_orderKbn)}"
                         Dim data As DataTable
                         data = tx.TransExecuteQuery(sql)
                         If data.Rows.Count = 0 Then
                             '発注データがない場合、新規追加する
-                            sql = $"insert into t_order values ({DBUtil.Q(row.item("jan_code"))}, {DBUtil.Q(row.item("eos_code"))}, {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))}, {DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd"))}, {DBUtil.Q(_orderKbn)}, {DBUtil.Q(q)})"
+                            sql = $"insert into t_order values ({DBUtil.Q(row.item("jan_code"))}, {DBUtil.Q(row.item("eos_code"))}, {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))}, {DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd"))}, {DBUtil.Q(_orderKbn)}, {DBUtil.Q(orderQuantity)})"
                             tx.TransExecuteNonQuery(sql)
                         Else
                             '発注データがある場合、更新する
-                            sql = $"update t_order set order_quantity = {DBUtil.Q(q)} where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))} and order_date = {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))} and arrive_date = {DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd"))} and order_kbn = {DBUtil.Q(_orderKbn)}"
+                            sql = $"update t_order set order_quantity = {DBUtil.Q(orderQuantity)} where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))} and order_date = {DBUtil.Q(_orderDate.ToString("yyyy-MM-dd"))} and arrive_date = {DBUtil.Q(_arriveDate.ToString("yyyy-MM-dd"))} and order_kbn = {DBUtil.Q(_orderKbn)}"
                             tx.TransExecuteNonQuery(sql)
                         End If
                     End If
                 End If
-                imove = False
+                recalculate = False
 
                 If Not row.Item("stock_quantity").Equals(row.Item("stock_quantity_db")) Then
                     '在庫数が変わっていた場合
@@ -446,46 +443,46 @@ Public Class AO1011T2
                         sql = $"delete from t_stock where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))}"
                         tx.TransExecuteNonQuery(sql)
                     End If
-                    imove = True
+                    recalculate = True
                 End If
 
-                k = String.Empty
-                c = String.Empty
+                itemSets = String.Empty
+                separator = String.Empty
                 If Not row.Item("quantity_in_box").Equals(row.Item("quantity_in_box_db")) Then
                     '入数が変わっていた場合
                     If row.Item("quantity_in_box") IsNot DBNull.Value Then
-                        k = k & $"{c}quantity_in_box = {DBUtil.Q(row.Item("quantity_in_box"))}"
+                        itemSets = itemSets & $"{separator}quantity_in_box = {DBUtil.Q(row.Item("quantity_in_box"))}"
                     Else
-                        k = k & $"{c}quantity_in_box = {"NULL"}"
+                        itemSets = itemSets & $"{separator}quantity_in_box = {"NULL"}"
                     End If
-                    c = ", "
-                    imove = True
+                    separator = ", "
+                    recalculate = True
                 End If
                 If Not row.Item("stop_order_flg").Equals(row.Item("stop_order_flg_db")) Then
                     '発注休止が変わっていた場合
                     If row.Item("stop_order_flg") IsNot DBNull.Value Then
-                        k = k & $"{c}stop_order_flg = {DBUtil.Q(row.Item("stop_order_flg"))}"
+                        itemSets = itemSets & $"{separator}stop_order_flg = {DBUtil.Q(row.Item("stop_order_flg"))}"
                     Else
-                        k = k & $"{c}stop_order_flg = {"NULL"}"
+                        itemSets = itemSets & $"{separator}stop_order_flg = {"NULL"}"
                     End If
-                    c = ", "
-                    imove = True
+                    separator = ", "
+                    recalculate = True
                 End If
                 If Not row.Item("require_stock").Equals(row.Item("require_stock_db")) Then
                     '必要在庫日数が変わっていた場合
                     If row.Item("require_stock") IsNot DBNull.Value Then
-                        k = k & $"{c}require_stock = {DBUtil.Q(row.Item("require_stock"))}"
+                        itemSets = itemSets & $"{separator}require_stock = {DBUtil.Q(row.Item("require_stock"))}"
                     Else
-                        k = k & $"{c}require_stock = {"NULL"}"
+                        itemSets = itemSets & $"{separator}require_stock = {"NULL"}"
                     End If
-                    c = ", "
-                    imove = True
+                    separator = ", "
+                    recalculate = True
                 End If
-                If k <> String.Empty Then
-                    sql = $"update m_item set {k} where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))}"
+                If itemSets <> String.Empty Then
+                    sql = $"update m_item set {itemSets} where jan_code = {DBUtil.Q(row.item("jan_code"))} and eos_code = {DBUtil.Q(row.item("eos_code"))}"
                     tx.TransExecuteNonQuery(sql)
                 End If
-                If imove Then
+                If recalculate Then
                     AIOrderUtil.CalcAIOrder(tx, _orderDate, row.item("jan_code"))
                 End If
             Next
