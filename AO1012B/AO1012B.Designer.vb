@@ -27,7 +27,7 @@ Partial Class AO1012B
         Me.lblSellerName = New System.Windows.Forms.Label()
         Me.txtSellerCode = New System.Windows.Forms.TextBox()
         Me.lblSeller = New System.Windows.Forms.Label()
-        Me.lblFolder = New System.Windows.Forms.Label()
+        Me.lblOrderDate = New System.Windows.Forms.Label()
         Me.lblDepartment = New System.Windows.Forms.Label()
         Me.txtDepartment = New System.Windows.Forms.TextBox()
         Me.lblOrdererName = New System.Windows.Forms.Label()
@@ -94,16 +94,16 @@ Partial Class AO1012B
         Me.lblSeller.TabIndex = 5
         Me.lblSeller.Text = "発注先"
         '
-        'lblFolder
+        'lblOrderDate
         '
-        Me.lblFolder.AutoSize = True
-        Me.lblFolder.Font = New System.Drawing.Font("メイリオ", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblFolder.Location = New System.Drawing.Point(90, 93)
-        Me.lblFolder.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.lblFolder.Name = "lblFolder"
-        Me.lblFolder.Size = New System.Drawing.Size(55, 23)
-        Me.lblFolder.TabIndex = 1
-        Me.lblFolder.Text = "発注日"
+        Me.lblOrderDate.AutoSize = True
+        Me.lblOrderDate.Font = New System.Drawing.Font("メイリオ", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblOrderDate.Location = New System.Drawing.Point(90, 93)
+        Me.lblOrderDate.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
+        Me.lblOrderDate.Name = "lblOrderDate"
+        Me.lblOrderDate.Size = New System.Drawing.Size(55, 23)
+        Me.lblOrderDate.TabIndex = 1
+        Me.lblOrderDate.Text = "発注日"
         '
         'lblDepartment
         '
@@ -268,11 +268,11 @@ Partial Class AO1012B
         Me.Controls.Add(Me.lblSellerName)
         Me.Controls.Add(Me.txtSellerCode)
         Me.Controls.Add(Me.lblSeller)
-        Me.Controls.Add(Me.lblFolder)
+        Me.Controls.Add(Me.lblOrderDate)
         Me.Name = "AO1012B"
         Me.ProgramTitle = "発注申請書印刷"
         Me.Text = "Form1"
-        Me.Controls.SetChildIndex(Me.lblFolder, 0)
+        Me.Controls.SetChildIndex(Me.lblOrderDate, 0)
         Me.Controls.SetChildIndex(Me.lblSeller, 0)
         Me.Controls.SetChildIndex(Me.txtSellerCode, 0)
         Me.Controls.SetChildIndex(Me.lblSellerName, 0)
@@ -303,7 +303,7 @@ Partial Class AO1012B
     Private WithEvents lblSellerName As Label
     Friend WithEvents txtSellerCode As TextBox
     Private WithEvents lblSeller As Label
-    Private WithEvents lblFolder As Label
+    Private WithEvents lblOrderDate As Label
     Friend WithEvents lblDepartment As Label
     Friend WithEvents txtDepartment As TextBox
     Friend WithEvents lblOrdererName As Label

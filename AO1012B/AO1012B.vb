@@ -1,12 +1,11 @@
 Imports System.Drawing.Printing
-Imports Common
 
 Public Class AO1012B
 
-    Dim _printingPage As Integer
+    Private _printingPage As Integer
     Private _pc As PrintCore ' 印刷
 
-#Region "FORM_LOG"
+#Region "FORM_LOAD"
     'Form load時のLogic
     Private Sub AO1012B_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -56,9 +55,6 @@ Public Class AO1012B
                 MsgBox("印刷できるデータがありません。", vbExclamation, "AI 発注システム")
                 Exit Sub
             End If
-            Dim fromPage As Integer = pd.PrinterSettings.FromPage
-            Dim toPage As Integer = pd.PrinterSettings.ToPage
-
             ' FromPage is 0 when the dialog sets no range, so printing then starts at page 1.
             If pd.PrinterSettings.FromPage = 0 Then
                 _printingPage = 1
@@ -121,7 +117,7 @@ Public Class AO1012B
 
         ' 発注先名称取得
         Dim sql = String.Format("select name, value5, value6 from m_kbn_name where kbn_code = {0} and name_code = {1}",
-                                DBUtil.Q("001"), DBUtil.Q(txtSellerCode.Text))
+                                DBUtil.Q(Constants.KbnCodeCustomerMaster), DBUtil.Q(txtSellerCode.Text))
         Dim dt As DataTable = DBUtil.ExecuteQuery(sql)
 
         If dt.Rows.Count > 0 Then
@@ -151,7 +147,7 @@ Public Class AO1012B
                 txtBumonCode.Text = txtBumonCode.Text.PadLeft(3, "0")
             End If
             Dim sql = String.Format("select name from m_kbn_name where kbn_code = {0} and name_code = {1}",
-                                    DBUtil.Q("004"), DBUtil.Q(txtBumonCode.Text))
+                                    DBUtil.Q(Constants.KbnCodeOrderBumonMaster), DBUtil.Q(txtBumonCode.Text))
             Dim dt As DataTable = DBUtil.ExecuteQuery(sql)
 
             If dt.Rows.Count > 0 Then

@@ -61,7 +61,7 @@ Public Class PrintCore
 
         sql = String.Format(
             "select o.jan_code, o.eos_code, i.sell_unit_price, o.order_quantity, i.item_name, i.buy_unit_price, i.quantity_per_order_unit, i.order_unit, i.quantity_in_box from t_order o inner join m_item i on i.jan_code = o.jan_code and i.eos_code = o.eos_code left join m_kbn_name kn4 on kn4.kbn_code = {0} and kn4.name_code = i.bumon_code left join m_kbn_name kn5 on kn5.kbn_code = {1} and kn5.name_code = i.class_code where {2}",
-            DBUtil.Q("004"), DBUtil.Q("005"), where)
+            DBUtil.Q(Constants.KbnCodeOrderBumonMaster), DBUtil.Q(Constants.KbnCodeOrderClassMaster), where)
         ' The sort order chosen on the screen: 0 by code, 1 by shelf number.
         sql &= If(_sortOrder = 1, " order by i.shelf_no, o.jan_code", " order by o.jan_code")
         _printData = DBUtil.ExecuteQuery(sql)
@@ -114,14 +114,14 @@ Public Class PrintCore
             Dim tel As String = String.Empty
             Dim fax As String = String.Empty
 
-            Dim dt As DataTable = DBUtil.ExecuteQuery(String.Format("select name from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q("001"), DBUtil.Q(_sellerCode)))
+            Dim dt As DataTable = DBUtil.ExecuteQuery(String.Format("select name from m_kbn_name where kbn_code = {0} and name_code = {1}", DBUtil.Q(Constants.KbnCodeCustomerMaster), DBUtil.Q(_sellerCode)))
             If dt.Rows.Count > 0 Then
                 name = dt.Rows(0)("name")
             End If
 
             ' Only the first kbn 010 row supplies the store's address, company, name, phone and
             ' fax. Missing values print as empty text.
-            dt = DBUtil.ExecuteQuery(String.Format("select name, value1, value2, value3, value4, value5 from m_kbn_name where kbn_code = {0}", DBUtil.Q("010")))
+            dt = DBUtil.ExecuteQuery(String.Format("select name, value1, value2, value3, value4, value5 from m_kbn_name where kbn_code = {0}", DBUtil.Q(Constants.KbnCodeShopInfoMaster)))
             If dt.Rows.Count > 0 Then
                 ad1 = Util.NullStr(dt.Rows(0)("value1"))
                 ad2 = Util.NullStr(dt.Rows(0)("value2"))
@@ -295,7 +295,7 @@ Public Class PrintCore
             g.DrawString(quantity.ToString("#,0"), font, Brushes.Black, New Point(Util.MmToCI(95)*magnification, top), strFormatR)
             g.DrawString(unitPriceSell.ToString("#,0"), font, Brushes.Black, New Point(Util.MmToCI(115)*magnification, top), strFormatR)
             g.DrawString(totalPriceSell.ToString("#,0"), font, Brushes.Black, New Point(Util.MmToCI(135)*magnification, top), strFormatR)
-            Dim checksum As String
+            Dim checkDigit As String
             ' The barcode is drawn at the row's first line with a height of three text lines,
             ' covering the whole item block.
             If _barcodeType = 0 Then
@@ -311,8 +311,8 @@ Public Class PrintCore
                 Dim eosCode As String = CStr(_printData.Rows(index)("eos_code"))
                 ' NW-7 content is the EOS code followed by its check digit from
                 ' Util.CheckDigitM10W1, wrapped in start/stop character A.
-                checksum = Util.CheckDigitM10W1(eosCode)
-                Cyrilor.SproutBarcode.NW7(String.Format("A{0}{1}A", eosCode, checksum), Util.MmToCI(165)*magnification, top, Util.MmToCI(25)*magnification, font.Height*3, g)
+                checkDigit = Util.CheckDigitM10W1(eosCode)
+                Cyrilor.SproutBarcode.NW7(String.Format("A{0}{1}A", eosCode, checkDigit), Util.MmToCI(165)*magnification, top, Util.MmToCI(25)*magnification, font.Height*3, g)
             End If
 
             top += font.Height
