@@ -1,7 +1,5 @@
 Option Explicit On
 
-Imports Common
-
 Public Class AO1022B
     Inherits AIOrder.BaseForm
 
@@ -16,7 +14,7 @@ Public Class AO1022B
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub IV1010B_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub AO1022B_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
 
         Try
             '区分ドロップダウンリストデータロード
@@ -40,9 +38,9 @@ Public Class AO1022B
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub IV1010B_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub AO1022B_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If IsExistsUncommitedRow() Then
+            If HasUncommittedRows() Then
                 If MsgBox("変更が保存されていません。" & vbCrLf &
                           "変更を破棄して画面を閉じてもよろしいですか?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "AI 発注システム") = MsgBoxResult.No Then
                     ' Answering No keeps the form open with its changes.
@@ -66,7 +64,7 @@ Public Class AO1022B
             ' Restoring the previous item at the revert below raises this event again; the key
             ' then equals _currentKbn, so nothing is reloaded or asked twice.
             If selectedItemData.Key <> _currentKbn Then
-                If IsExistsUncommitedRow() Then
+                If HasUncommittedRows() Then
                     If MsgBox("現在選択されている区分の変更が保存されていません。" & vbCrLf &
                           "変更を破棄して区分を変更してもよろしいですか?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "AI 発注システム") = MsgBoxResult.No Then
                         ' SearchDropDownItem returns Nothing when no item has this key.
@@ -87,7 +85,7 @@ Public Class AO1022B
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub IV1010B_FunctionKeyDown(sender As Object, e As KeyEventArgs) Handles Me.FunctionKeyDown
+    Private Sub AO1022B_FunctionKeyDown(sender As Object, e As KeyEventArgs) Handles Me.FunctionKeyDown
         Try
             Select Case e.KeyCode
                 Case Keys.F3
@@ -116,7 +114,7 @@ Public Class AO1022B
 
         ' The category list is the kbn_code "000" rows, the category master "000" itself included;
         ' each row's name_code becomes a selectable category key.
-        Dim dataTbl As DataTable = DBUtil.ExecuteQuery(String.Format("select * from m_kbn_name where kbn_code = '{0}'", "000"))
+        Dim dataTbl As DataTable = DBUtil.ExecuteQuery(String.Format("select * from m_kbn_name where kbn_code = '{0}'", Constants.KbnCodeKbnNameMaster))
         Dim listData As New DropDownListDataList
 
         For Each dr As DataRow In dataTbl.Rows
@@ -146,20 +144,20 @@ Public Class AO1022B
 
             Dim valueDr As DataRow = valueDataTbl.Rows(0)
             Dim colName As String
-            Dim dpColumn As DataGridViewColumn
+            Dim valueColumn As DataGridViewColumn
 
             For i As Integer = 1 To 10
 
                 colName = String.Format("Value{0}", i)
-                dpColumn = dgvNameValueList.Columns(colName)
+                valueColumn = dgvNameValueList.Columns(colName)
 
                 ' A null heading hides the column, so only the values a category defines are
                 ' shown.
                 If valueDr(colName) IsNot DBNull.Value Then
-                    dpColumn.HeaderText = CStr(valueDr(colName))
-                    dpColumn.Visible = True
+                    valueColumn.HeaderText = CStr(valueDr(colName))
+                    valueColumn.Visible = True
                 Else
-                    dpColumn.Visible = False
+                    valueColumn.Visible = False
                 End If
             Next
 
@@ -181,7 +179,7 @@ Public Class AO1022B
     ''' データ未登録行の有無
     ''' </summary>
     ''' <returns></returns>
-    Private Function IsExistsUncommitedRow() As Boolean
+    Private Function HasUncommittedRows() As Boolean
         Dim result As Boolean = False
         ' A value typed into the grid counts too: under Mono it stays in the editor, or in its row's
         ' edit, when the focus moves to the category list or F12 is pressed.
@@ -254,10 +252,10 @@ Public Class AO1022B
 
                             '名称コード重複チェック
                             Dim count As Integer = 0
-                            For Each rowCount As DataRow In dataView.Table.Rows
+                            For Each otherRow As DataRow In dataView.Table.Rows
                                 ' The count includes the row itself, so codes A, B, A give A a
                                 ' count of 2.
-                                If (rowCount.RowState <> DataRowState.Deleted AndAlso (rowCount("name_code").Equals(row("name_code")))) Then
+                                If (otherRow.RowState <> DataRowState.Deleted AndAlso (otherRow("name_code").Equals(row("name_code")))) Then
                                     count += 1
                                 End If
                             Next
@@ -291,7 +289,7 @@ Public Class AO1022B
                     Next
                     db.CommitTransaction()
                 End Using
-                If selectedItemData.Key = "000" Then
+                If selectedItemData.Key = Constants.KbnCodeKbnNameMaster Then
                     LoadKbnList()
                 End If
                 ' A fresh table has every row Unchanged, so the unsaved-change check is clear

@@ -157,7 +157,7 @@ Partial Class AO1022B
         Me.ddlKbnCode.Size = New System.Drawing.Size(676, 31)
         Me.ddlKbnCode.TabIndex = 2
         '
-        'IV1010B
+        'AO1022B
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 23.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -166,7 +166,7 @@ Partial Class AO1022B
         Me.Controls.Add(Me.dgvNameValueList)
         Me.Controls.Add(Me.lblKbnCode)
         Me.FunctionGuideVisible = True
-        Me.Name = "IV1010B"
+        Me.Name = "AO1022B"
         Me.ProgramTitle = "区分名称マスタメンテナンス"
         Me.Text = "Form1"
         Me.TitleVisible = True
