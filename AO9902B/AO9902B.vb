@@ -64,16 +64,16 @@ Public Class AO9902B
     Private Sub ReceivePOSData()
         ' Settings are read here rather than the text boxes, so edits count only after F9 stores
         ' them.
-        Dim fileInfo As String = My.Settings.FileName
-        Dim searchStrOfFileInfo As String = "yymmdd"
+        Dim fileNamePattern As String = My.Settings.FileName
+        Dim datePlaceholder As String = "yymmdd"
         ' The "yymmdd" placeholder becomes the day before today in yyMMdd form. Only that
         ' lowercase spelling is replaced.
-        Dim fileName As String = fileInfo.Replace(searchStrOfFileInfo, Today.AddDays(-1).ToString("yyMMdd"))
+        Dim fileName As String = fileNamePattern.Replace(datePlaceholder, Today.AddDays(-1).ToString("yyMMdd"))
 
         ' The name pattern must contain "*". Without it IndexOf returns -1 and Substring throws.
         ' The text before "*" is the prefix and the text after it is the suffix.
-        Dim serachStrOfFileName As String = fileName.Substring(0, fileName.IndexOf("*"))
-        Dim serachStrOfFileNameEnd As String = fileName.Substring(fileName.IndexOf("*") + 1)
+        Dim fileNamePrefix As String = fileName.Substring(0, fileName.IndexOf("*"))
+        Dim fileNameSuffix As String = fileName.Substring(fileName.IndexOf("*") + 1)
 
         ' Backslashes become slashes and a leading slash is dropped, because the URI format
         ' already puts one after the host. A trailing slash is added so the file name can be
@@ -100,17 +100,17 @@ Public Class AO9902B
         ' An empty listing downloads nothing.
         If fileList <> String.Empty Then
             Dim posDataFile As String = String.Empty
-            Dim serchStartIndex As Integer = 0
+            Dim searchStartIndex As Integer = 0
             ' Each match runs from the prefix to the next suffix found at or after the current
             ' position. The largest name by string comparison wins, so names that differ only in a
             ' sortable time part pick the latest.
-            While fileList.IndexOf(serachStrOfFileName, serchStartIndex) <> -1
-                Dim file As String = fileList.Substring(fileList.IndexOf(serachStrOfFileName, serchStartIndex), fileList.IndexOf(serachStrOfFileNameEnd, serchStartIndex) + serachStrOfFileNameEnd.Length - fileList.IndexOf(serachStrOfFileName, serchStartIndex))
+            While fileList.IndexOf(fileNamePrefix, searchStartIndex) <> -1
+                Dim file As String = fileList.Substring(fileList.IndexOf(fileNamePrefix, searchStartIndex), fileList.IndexOf(fileNameSuffix, searchStartIndex) + fileNameSuffix.Length - fileList.IndexOf(fileNamePrefix, searchStartIndex))
                 If file > posDataFile Then
                     posDataFile = file
                 End If
-                serchStartIndex = fileList.IndexOf(serachStrOfFileNameEnd, serchStartIndex) + serachStrOfFileNameEnd.Length
-                If serchStartIndex >= fileList.Length Then
+                searchStartIndex = fileList.IndexOf(fileNameSuffix, searchStartIndex) + fileNameSuffix.Length
+                If searchStartIndex >= fileList.Length Then
                     Exit While
                 End If
             End While
