@@ -206,12 +206,12 @@ namespace AIOrder
 
                 try
                 {
-                    using (var DB = new DBUtil())
+                    using (var db = new DBUtil())
                     {
                         // Empty department and JAN text are passed through unchanged. Per the
                         // on-screen hint, leaving both blank recalculates every product.
-                        AIOrderUtil.CalcAIOrder(DB, dtpOrderDate.Value, txtBumonCode.Text, txtJanCode.Text,
-                            new AIOrderUtil.RenewProgressDelegate(RenewProgress));
+                        AIOrderUtil.CalcAIOrder(db, dtpOrderDate.Value, txtBumonCode.Text, txtJanCode.Text,
+                            RenewProgress);
                     }
                     lblProgress.Text = string.Empty;
                     Application.DoEvents();
