@@ -125,15 +125,15 @@ Public Class AO9002C
     End Sub
 
     Private Sub SetCalendar()
-        Dim today As Date = New Date(_value.Year, _value.Month, 1)
-        Dim d As Date = today
+        Dim firstOfMonth As Date = New Date(_value.Year, _value.Month, 1)
+        Dim d As Date = firstOfMonth
 
-        lblYearMonth.Text = today.ToString("yyyy年 MM月")
+        lblYearMonth.Text = firstOfMonth.ToString("yyyy年 MM月")
         For i = 0 To 41
             ' Cells before the first weekday stay blank. DayOfWeek counts Sunday as 0, matching
             ' column 0. Example: a month starting on Wednesday (3) leaves cells 0 to 2 empty and
             ' puts day 1 in cell 3.
-            If i < today.DayOfWeek Then
+            If i < firstOfMonth.DayOfWeek Then
                 _lblDay(i).Text = String.Empty
                 _lblDay(i).Cursor = Cursors.Default
             Else
@@ -235,11 +235,11 @@ Public Class AO9002C
     ''' in the grid.
     ''' </summary>
     Private Sub HighlightSelectedDay()
-        Dim today As Date = New Date(_value.Year, _value.Month, 1)
-        Dim d As Date = today
+        Dim firstOfMonth As Date = New Date(_value.Year, _value.Month, 1)
+        Dim d As Date = firstOfMonth
 
         For i = 0 To 41
-            If i < today.DayOfWeek Then
+            If i < firstOfMonth.DayOfWeek Then
                 _lblDay(i).BackColor = SystemColors.Control
 
                 ' Column 0 is Sunday, shown red. Column 6 is Saturday, shown blue. The same rule

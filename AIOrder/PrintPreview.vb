@@ -2,14 +2,6 @@ Imports System.ComponentModel
 
 Public Class PrintPreview
     Private _pc As PrintCoreBase
-    Private _orderDate As Date
-    Private _arriveDate As Date
-    Private _sellerCode As String
-    Private _bumonCode As String
-    Private _sellerDepartmentName As String
-    Private _ordererName As String
-    Private _orderKbn As Integer
-    Private _barcodeType As Integer
     Private _page As Integer
     Private _printingPage As Integer
     Private _magnification As Single
