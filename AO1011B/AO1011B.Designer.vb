@@ -41,7 +41,7 @@ Partial Class AO1011B
         Me.lblTemperatureSlash = New System.Windows.Forms.Label()
         Me.lblTemperatureTitle = New System.Windows.Forms.Label()
         Me.ddlWeather = New System.Windows.Forms.ComboBox()
-        Me.lblWeatherTItle = New System.Windows.Forms.Label()
+        Me.lblWeatherTitle = New System.Windows.Forms.Label()
         Me.txtLowTemperature = New System.Windows.Forms.TextBox()
         Me.txtHighTemperature = New System.Windows.Forms.TextBox()
         Me.txtMemo = New System.Windows.Forms.TextBox()
@@ -229,14 +229,14 @@ Partial Class AO1011B
         Me.ddlWeather.Size = New System.Drawing.Size(141, 31)
         Me.ddlWeather.TabIndex = 27
         '
-        'lblWeatherTItle
+        'lblWeatherTitle
         '
-        Me.lblWeatherTItle.AutoSize = True
-        Me.lblWeatherTItle.Location = New System.Drawing.Point(490, 93)
-        Me.lblWeatherTItle.Name = "lblWeatherTItle"
-        Me.lblWeatherTItle.Size = New System.Drawing.Size(40, 23)
-        Me.lblWeatherTItle.TabIndex = 26
-        Me.lblWeatherTItle.Text = "天気"
+        Me.lblWeatherTitle.AutoSize = True
+        Me.lblWeatherTitle.Location = New System.Drawing.Point(490, 93)
+        Me.lblWeatherTitle.Name = "lblWeatherTitle"
+        Me.lblWeatherTitle.Size = New System.Drawing.Size(40, 23)
+        Me.lblWeatherTitle.TabIndex = 26
+        Me.lblWeatherTitle.Text = "天気"
         '
         'txtLowTemperature
         '
@@ -322,7 +322,7 @@ Partial Class AO1011B
         Me.Controls.Add(Me.lblTemperatureSlash)
         Me.Controls.Add(Me.lblTemperatureTitle)
         Me.Controls.Add(Me.ddlWeather)
-        Me.Controls.Add(Me.lblWeatherTItle)
+        Me.Controls.Add(Me.lblWeatherTitle)
         Me.Controls.Add(Me.txtLowTemperature)
         Me.Controls.Add(Me.txtHighTemperature)
         Me.Controls.Add(Me.txtMemo)
@@ -354,7 +354,7 @@ Partial Class AO1011B
         Me.Controls.SetChildIndex(Me.txtMemo, 0)
         Me.Controls.SetChildIndex(Me.txtHighTemperature, 0)
         Me.Controls.SetChildIndex(Me.txtLowTemperature, 0)
-        Me.Controls.SetChildIndex(Me.lblWeatherTItle, 0)
+        Me.Controls.SetChildIndex(Me.lblWeatherTitle, 0)
         Me.Controls.SetChildIndex(Me.ddlWeather, 0)
         Me.Controls.SetChildIndex(Me.lblTemperatureTitle, 0)
         Me.Controls.SetChildIndex(Me.lblTemperatureSlash, 0)
@@ -391,7 +391,7 @@ Partial Class AO1011B
     Friend WithEvents lblTemperatureSlash As Label
     Friend WithEvents lblTemperatureTitle As Label
     Friend WithEvents ddlWeather As ComboBox
-    Friend WithEvents lblWeatherTItle As Label
+    Friend WithEvents lblWeatherTitle As Label
     Friend WithEvents txtLowTemperature As TextBox
     Friend WithEvents txtHighTemperature As TextBox
     Friend WithEvents txtMemo As TextBox

@@ -26,7 +26,7 @@ Public Class AO1011T
     Private _weatherData As DataTable
     ''' <summary>
     ''' 0 = last-sales order, 1 = item-name order. The value must stay in step with
-    ''' FunctionGuide(1).
+    ''' FunctionGuide(FunctionKey.F1).
     ''' </summary>
     Private _sortMode As Integer
 
@@ -67,22 +67,22 @@ Public Class AO1011T
     Private Sub AO1011T_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' The EnabledFunctions and FunctionGuide index equals the F-key number. ToggleSortMode and
         ' ToggleMoveDirection later overwrite guides 1 and 3.
-        EnabledFunctions(1) = True
-        FunctionGuide(1) = "売上日順"
-        EnabledFunctions(3) = True
-        FunctionGuide(3) = "横移動"
-        EnabledFunctions(6) = True
-        FunctionGuide(6) = "前年同月"
-        EnabledFunctions(7) = True
-        FunctionGuide(7) = "ｶﾚﾝﾀﾞｰ"
-        EnabledFunctions(9) = True
-        FunctionGuide(9) = "入力完了"
-        EnabledFunctions(10) = True
-        FunctionGuide(10) = "発注ｸﾘｱ"
-        EnabledFunctions(11) = True
-        FunctionGuide(11) = "入力取消"
-        EnabledFunctions(12) = True
-        FunctionGuide(12) = "終了"
+        EnabledFunctions(FunctionKey.F1) = True
+        FunctionGuide(FunctionKey.F1) = "売上日順"
+        EnabledFunctions(FunctionKey.F3) = True
+        FunctionGuide(FunctionKey.F3) = "横移動"
+        EnabledFunctions(FunctionKey.F6) = True
+        FunctionGuide(FunctionKey.F6) = "前年同月"
+        EnabledFunctions(FunctionKey.F7) = True
+        FunctionGuide(FunctionKey.F7) = "ｶﾚﾝﾀﾞｰ"
+        EnabledFunctions(FunctionKey.F9) = True
+        FunctionGuide(FunctionKey.F9) = "入力完了"
+        EnabledFunctions(FunctionKey.F10) = True
+        FunctionGuide(FunctionKey.F10) = "発注ｸﾘｱ"
+        EnabledFunctions(FunctionKey.F11) = True
+        FunctionGuide(FunctionKey.F11) = "入力取消"
+        EnabledFunctions(FunctionKey.F12) = True
+        FunctionGuide(FunctionKey.F12) = "終了"
 
         ' The relative path resolves against the current directory. The first line must be
         ' yyyyMMdd, or ParseExact throws and the load stops.
@@ -509,7 +509,7 @@ Public Class AO1011T
         psgOrderList.DataSource = _tableView
         psgOrderList.ChangeData()
         ' The guide and _sortMode are reset together so the next F1 switches to item-name order.
-        FunctionGuide(1) = "売上日順"
+        FunctionGuide(FunctionKey.F1) = "売上日順"
         _sortMode = 0
 
         '絞込み条件の初期化
@@ -525,28 +525,28 @@ Public Class AO1011T
     ''' to the grid.
     ''' </summary>
     Private Sub psgOrderList_TableHeaderPaint(ByVal sender As Object, ByVal e As PaintEventArgs, ByVal column As Integer, ByVal tier As Integer, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer) Handles psgOrderList.TableHeaderPaint
-        Dim sf1 = New StringFormat
-        sf1.Alignment = StringAlignment.Near
-        Dim sf2 = New StringFormat
-        sf2.Alignment = StringAlignment.Far
-        Dim sf3 = New StringFormat
-        sf3.Alignment = StringAlignment.Center
+        Dim leftAlign = New StringFormat
+        leftAlign.Alignment = StringAlignment.Near
+        Dim rightAlign = New StringFormat
+        rightAlign.Alignment = StringAlignment.Far
+        Dim centerAlign = New StringFormat
+        centerAlign.Alignment = StringAlignment.Center
 
         If tier = 2 Then
-            Dim targetday As Date
+            Dim targetDay As Date
 
             ' Columns 1-7 map to _prevBaseDate + 0..6 and columns 12-18 to _orderDate + 0..6.
             If column >= 1 AndAlso column <= 7 Then
-                targetday = _prevBaseDate.AddDays(column - 1)
+                targetDay = _prevBaseDate.AddDays(column - 1)
             ElseIf column >= 12 AndAlso column <= 18 Then
-                targetday = _orderDate.AddDays(column - 12)
+                targetDay = _orderDate.AddDays(column - 12)
             Else
                 Exit Sub
             End If
 
             Dim dr() As DataRow
             ' When several weather rows share a date, only the first is drawn.
-            dr = _weatherData.Select(String.Format("weather_date = {0}", DBUtil.Q(targetday.ToString("yyyy-MM-dd"))))
+            dr = _weatherData.Select(String.Format("weather_date = {0}", DBUtil.Q(targetDay.ToString("yyyy-MM-dd"))))
 
             If dr.Count > 0 Then
 
@@ -561,10 +561,10 @@ Public Class AO1011T
                     e.Graphics.DrawImage(image, x + 27, y + 3, 45, 27)
                 End If
 
-                e.Graphics.DrawString(GetWeatherName(dr(0)("weather_no")), New Font("メイリオ", 9), Brushes.Black, New PointF(x + 50, y + 30), sf3)
-                e.Graphics.DrawString(dr(0)("high_temp"), New Font("メイリオ", 9), Brushes.Red, New PointF(x + 40, y + 42), sf2)
-                e.Graphics.DrawString("/", New Font("メイリオ", 9), Brushes.Black, New PointF(x + 50, y + 42), sf3)
-                e.Graphics.DrawString(dr(0)("low_temp"), New Font("メイリオ", 9), Brushes.DodgerBlue, New PointF(x + 60, y + 42), sf1)
+                e.Graphics.DrawString(GetWeatherName(dr(0)("weather_no")), New Font("メイリオ", 9), Brushes.Black, New PointF(x + 50, y + 30), centerAlign)
+                e.Graphics.DrawString(dr(0)("high_temp"), New Font("メイリオ", 9), Brushes.Red, New PointF(x + 40, y + 42), rightAlign)
+                e.Graphics.DrawString("/", New Font("メイリオ", 9), Brushes.Black, New PointF(x + 50, y + 42), centerAlign)
+                e.Graphics.DrawString(dr(0)("low_temp"), New Font("メイリオ", 9), Brushes.DodgerBlue, New PointF(x + 60, y + 42), leftAlign)
 
             End If
         End If
@@ -700,65 +700,60 @@ Public Class AO1011T
         If dlg.ShowDialog() = DialogResult.OK Then
             _filterData = dlg.FilterData
 
-            Dim sql1 As String = String.Empty
-            Dim sql2 As String = String.Empty
+            Dim filterText As String = String.Empty
+            Dim operatorAnd As String = String.Empty
 
             ' The seller condition goes in first so every later word is joined with " and ".
             If _sellerCode <> String.Empty Then
-                sql1 = String.Format("seller_code = {0}", DBUtil.Q(_sellerCode))
-                sql2 = " and "
+                filterText = String.Format("seller_code = {0}", DBUtil.Q(_sellerCode))
+                operatorAnd = " and "
             End If
 
             If _filterData.itemName <> String.Empty Then
-                Dim itemNames As String = _filterData.itemName
-                Dim words As String() = itemNames.Replace("　", " ").Split(" "c)
+                Dim words As String() = _filterData.itemName.Replace("　", " ").Split(" "c)
 
                 For Each word As String In words
                     ' Each word becomes a contains-match. An empty word from doubled spaces
                     ' becomes '%%', which matches any non-null value.
-                    sql1 += sql2 + String.Format("item_name like {0}", DBUtil.Q(String.Format("%{0}%", word)))
-                    sql2 = " and "
+                    filterText += operatorAnd + String.Format("item_name like {0}", DBUtil.Q(String.Format("%{0}%", word)))
+                    operatorAnd = " and "
                 Next
             End If
             If _filterData.shelfNo <> String.Empty Then
-                Dim itemNames As String = _filterData.shelfNo
-                Dim words As String() = itemNames.Replace("　", " ").Split(" "c)
+                Dim words As String() = _filterData.shelfNo.Replace("　", " ").Split(" "c)
 
                 For Each word As String In words
-                    sql1 += sql2 + String.Format("shelf_no like {0}", DBUtil.Q(String.Format("%{0}%", word)))
-                    sql2 = " and "
+                    filterText += operatorAnd + String.Format("shelf_no like {0}", DBUtil.Q(String.Format("%{0}%", word)))
+                    operatorAnd = " and "
                 Next
             End If
             If _filterData.classCode <> String.Empty Then
-                Dim itemNames As String = _filterData.classCode
-                Dim words As String() = itemNames.Replace("　", " ").Split(" "c)
+                Dim words As String() = _filterData.classCode.Replace("　", " ").Split(" "c)
 
                 For Each word As String In words
-                    sql1 += sql2 + String.Format("class_code like {0}", DBUtil.Q(String.Format("%{0}%", word)))
-                    sql2 = " and "
+                    filterText += operatorAnd + String.Format("class_code like {0}", DBUtil.Q(String.Format("%{0}%", word)))
+                    operatorAnd = " and "
                 Next
             End If
             If _filterData.janCode <> String.Empty Then
-                Dim itemNames As String = _filterData.janCode
-                Dim words As String() = itemNames.Replace("　", " ").Split(" "c)
+                Dim words As String() = _filterData.janCode.Replace("　", " ").Split(" "c)
 
                 For Each word As String In words
-                    sql1 += sql2 + String.Format("jan_code like {0}", DBUtil.Q(String.Format("%{0}%", word)))
-                    sql2 = " and "
+                    filterText += operatorAnd + String.Format("jan_code like {0}", DBUtil.Q(String.Format("%{0}%", word)))
+                    operatorAnd = " and "
                 Next
             End If
             If _filterData.eosCode <> String.Empty Then
-                Dim itemNames As String = _filterData.eosCode
-                Dim words As String() = itemNames.Replace("　", " ").Split(" "c)
+                Dim words As String() = _filterData.eosCode.Replace("　", " ").Split(" "c)
 
                 For Each word As String In words
-                    sql1 += sql2 + String.Format("eos_code like {0}", DBUtil.Q(String.Format("%{0}%", word)))
-                    sql2 = " and "
+                    filterText += operatorAnd + String.Format("eos_code like {0}", DBUtil.Q(String.Format("%{0}%", word)))
+                    operatorAnd = " and "
                 Next
             End If
 
             ' An empty string removes the filter and shows all rows.
-            _tableView.RowFilter = sql1
+            _tableView.RowFilter = filterText
             psgOrderList.ChangeData()
         End If
     End Sub
@@ -793,12 +788,12 @@ Public Class AO1011T
             Case 0
                 _tableView.Sort = "item_name"
                 psgOrderList.ChangeData()
-                FunctionGuide(1) = "品名順"
+                FunctionGuide(FunctionKey.F1) = "品名順"
                 _sortMode = 1
             Case 1
                 _tableView.Sort = "last_sell_date desc, last_sell_quantity desc, jan_code"
                 psgOrderList.ChangeData()
-                FunctionGuide(1) = "売上日順"
+                FunctionGuide(FunctionKey.F1) = "売上日順"
                 _sortMode = 0
         End Select
     End Sub
@@ -806,10 +801,10 @@ Public Class AO1011T
     Private Sub ToggleMoveDirection()
         If psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Horizontal Then
             psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Vertical
-            FunctionGuide(3) = "縦移動"
+            FunctionGuide(FunctionKey.F3) = "縦移動"
         ElseIf psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Vertical Then
             psgOrderList.EnterMoveDirection = PsGridView.MoveDirection.Horizontal
-            FunctionGuide(3) = "横移動"
+            FunctionGuide(FunctionKey.F3) = "横移動"
         End If
     End Sub
 
@@ -844,7 +839,6 @@ Public Class AO1011T
         ' in the same order and count as _tableData.
         For i As Integer = 0 To tmp.Rows.Count - 1
             Dim dr As DataRow = _tableData.Rows(i)
-            Dim janCode As String = _tableData.Rows(i)("jan_code")
             ' Only the past-week suffixes 8-14 are copied, so unsaved order-week entries in 15-21
             ' and the sort and filter survive the base-date change.
             For j As Integer = 8 To 14

@@ -8,7 +8,6 @@ Public Class AO1011T2
     Private _lastOrderDateTo As Date
     Private _tableData As DataTable
     Private _tableView As DataView
-    Private _memoData As DataTable
     Private _weatherData As DataTable
     Private _sortMode As Integer
     Private _prevBaseDate As Date
@@ -29,22 +28,22 @@ Public Class AO1011T2
     End Sub
 
     Private Sub AO1011T2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.EnabledFunctions(1) = True
-        Me.FunctionGuide(1) = "売上日順"
-        Me.EnabledFunctions(3) = True
-        Me.FunctionGuide(3) = "横移動"
-        Me.EnabledFunctions(6) = True
-        Me.FunctionGuide(6) = "前年同月"
-        Me.EnabledFunctions(7) = True
-        Me.FunctionGuide(7) = "ｶﾚﾝﾀﾞｰ"
-        Me.EnabledFunctions(9) = True
-        Me.FunctionGuide(9) = "入力完了"
-        Me.EnabledFunctions(10) = True
-        Me.FunctionGuide(10) = "発注ｸﾘｱ"
-        Me.EnabledFunctions(11) = True
-        Me.FunctionGuide(11) = "入力取消"
-        Me.EnabledFunctions(12) = True
-        Me.FunctionGuide(12) = "終了"
+        Me.EnabledFunctions(FunctionKey.F1) = True
+        Me.FunctionGuide(FunctionKey.F1) = "売上日順"
+        Me.EnabledFunctions(FunctionKey.F3) = True
+        Me.FunctionGuide(FunctionKey.F3) = "横移動"
+        Me.EnabledFunctions(FunctionKey.F6) = True
+        Me.FunctionGuide(FunctionKey.F6) = "前年同月"
+        Me.EnabledFunctions(FunctionKey.F7) = True
+        Me.FunctionGuide(FunctionKey.F7) = "ｶﾚﾝﾀﾞｰ"
+        Me.EnabledFunctions(FunctionKey.F9) = True
+        Me.FunctionGuide(FunctionKey.F9) = "入力完了"
+        Me.EnabledFunctions(FunctionKey.F10) = True
+        Me.FunctionGuide(FunctionKey.F10) = "発注ｸﾘｱ"
+        Me.EnabledFunctions(FunctionKey.F11) = True
+        Me.FunctionGuide(FunctionKey.F11) = "入力取消"
+        Me.EnabledFunctions(FunctionKey.F12) = True
+        Me.FunctionGuide(FunctionKey.F12) = "終了"
 
         If IO.File.Exists("opstart.txt") Then
             Using r As New IO.StreamReader("opstart.txt")
@@ -203,14 +202,14 @@ Public Class AO1011T2
                     dr!order_interval = $"{dr!interval_value}日ごと"
                 End If
             ElseIf dr!interval_type = 2 Then
-                Dim wnames As New List(Of String)
+                Dim weekdayNames As New List(Of String)
                 For wno As Integer = 0 To 6
                     If Not ((dr!interval_value And Math.Pow(2, wno)) = 0) Then
-                        wnames.Add("日月火水木金土".Substring(wno, 1))
+                        weekdayNames.Add(Constants.weekdayShortString.Substring(wno, 1))
                     End If
                 Next
-                If wnames.Count > 0 Then
-                    dr!order_interval = String.Join("、", wnames)
+                If weekdayNames.Count > 0 Then
+                    dr!order_interval = String.Join("、", weekdayNames)
                 Else
                     dr!order_interval = "無効な設定"
                 End If
@@ -239,7 +238,7 @@ Public Class AO1011T2
         End If
         Me.psgOrderList.DataSource = _tableView
         Me.psgOrderList.ChangeData()
-        Me.FunctionGuide(1) = "売上日順"
+        Me.FunctionGuide(FunctionKey.F1) = "売上日順"
         _sortMode = 0
         _filterData.itemName = String.Empty
         _filterData.shelfNo = String.Empty
@@ -319,12 +318,12 @@ Public Class AO1011T2
             Case 0
                 _tableView.Sort = "item_name"
                 Me.psgOrderList.ChangeData()
-                Me.FunctionGuide(1) = "品名順"
+                Me.FunctionGuide(FunctionKey.F1) = "品名順"
                 _sortMode = 1
             Case 1
                 _tableView.Sort = "last_sell_date desc, last_sell_quantity desc, jan_code"
                 Me.psgOrderList.ChangeData()
-                Me.FunctionGuide(1) = "売上日順"
+                Me.FunctionGuide(FunctionKey.F1) = "売上日順"
                 _sortMode = 0
         End Select
     End Sub
@@ -332,10 +331,10 @@ Public Class AO1011T2
     Private Sub ToggleMoveDirection()
         If Me.psgOrderList.EnterMoveDirection = Cyrilor.PsGridView.MoveDirection.Horizontal Then
             Me.psgOrderList.EnterMoveDirection = Cyrilor.PsGridView.MoveDirection.Vertical
-            Me.FunctionGuide(3) = "縦移動"
+            Me.FunctionGuide(FunctionKey.F3) = "縦移動"
         ElseIf Me.psgOrderList.EnterMoveDirection = Cyrilor.PsGridView.MoveDirection.Vertical Then
             Me.psgOrderList.EnterMoveDirection = Cyrilor.PsGridView.MoveDirection.Horizontal
-            Me.FunctionGuide(3) = "横移動"
+            Me.FunctionGuide(FunctionKey.F3) = "横移動"
         End If
     End Sub
 
@@ -361,8 +360,6 @@ Public Class AO1011T2
         For i As Integer = 0 To refData.Rows.Count - 1
             Dim dr As DataRow
             dr = _tableData.Rows(i)
-            Dim janCode As String
-            janCode = _tableData.Rows(i)!jan_code
             For j As Integer = 1 To 14
                 dr($"sell_quantity{j}") = refData.Rows(i)($"sell_quantity{j}")
             Next
