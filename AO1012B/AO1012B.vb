@@ -9,12 +9,12 @@ Public Class AO1012B
     'Form load時のLogic
     Private Sub AO1012B_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Me.EnabledFunctions(9) = True
-        Me.FunctionGuide(9) = "印刷"
-        Me.EnabledFunctions(10) = True
-        Me.FunctionGuide(10) = "ﾌﾟﾚﾋﾞｭｰ"
-        Me.EnabledFunctions(12) = True
-        Me.FunctionGuide(12) = "終了"
+        Me.EnabledFunctions(FunctionKey.F9) = True
+        Me.FunctionGuide(FunctionKey.F9) = "印刷"
+        Me.EnabledFunctions(FunctionKey.F10) = True
+        Me.FunctionGuide(FunctionKey.F10) = "ﾌﾟﾚﾋﾞｭｰ"
+        Me.EnabledFunctions(FunctionKey.F12) = True
+        Me.FunctionGuide(FunctionKey.F12) = "終了"
 
         Me.dtpOrderDate.Value = Today
         Me.dtpArriveDate.Value = Today.AddDays(1)

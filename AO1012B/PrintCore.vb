@@ -107,8 +107,8 @@ Public Class PrintCore
 
         If page = 1 Then
             Dim name As String = String.Empty
-            Dim ad1 As String = String.Empty
-            Dim ad2 As String = String.Empty
+            Dim address1 As String = String.Empty
+            Dim address2 As String = String.Empty
             Dim companyName As String = String.Empty
             Dim storeName As String = String.Empty
             Dim tel As String = String.Empty
@@ -123,8 +123,8 @@ Public Class PrintCore
             ' fax. Missing values print as empty text.
             dt = DBUtil.ExecuteQuery(String.Format("select name, value1, value2, value3, value4, value5 from m_kbn_name where kbn_code = {0}", DBUtil.Q(Constants.KbnCodeShopInfoMaster)))
             If dt.Rows.Count > 0 Then
-                ad1 = Util.NullStr(dt.Rows(0)("value1"))
-                ad2 = Util.NullStr(dt.Rows(0)("value2"))
+                address1 = Util.NullStr(dt.Rows(0)("value1"))
+                address2 = Util.NullStr(dt.Rows(0)("value2"))
                 companyName = Util.NullStr(dt.Rows(0)("value3"))
                 storeName = Util.NullStr(dt.Rows(0)("name"))
                 tel = Util.NullStr(dt.Rows(0)("value4"))
@@ -177,7 +177,7 @@ Public Class PrintCore
             g.DrawString("〒/住所", font, Brushes.Black, New PointF(Util.MmToCI(105) * magnification, top), strFormatL)
             ' The address wraps inside a box AddressLineNum lines tall. The next line advances by
             ' the same height so the company name doesn't overlap it.
-            g.DrawString(String.Format("{0} {1}", ad1, ad2), font, Brushes.Black, New RectangleF(Util.MmToCI(120) * magnification, top, Util.MmToCI(70) * magnification, font.Height * My.Settings.AddressLineNum), strFormatL)
+            g.DrawString(String.Format("{0} {1}", address1, address2), font, Brushes.Black, New RectangleF(Util.MmToCI(120) * magnification, top, Util.MmToCI(70) * magnification, font.Height * My.Settings.AddressLineNum), strFormatL)
             top += font.Height * My.Settings.AddressLineNum
 
             g.DrawString("会社名", font, Brushes.Black, New PointF(Util.MmToCI(105) * magnification, top), strFormatL)
