@@ -20,12 +20,12 @@ Public Class AO1022B
             '区分ドロップダウンリストデータロード
             LoadKbnList()
             'Function
-            EnabledFunctions(3) = True
-            FunctionGuide(3) = "行削除"
-            EnabledFunctions(9) = True
-            FunctionGuide(9) = "入力完了"
-            EnabledFunctions(12) = True
-            FunctionGuide(12) = "終了"
+            EnabledFunctions(FunctionKey.F3) = True
+            FunctionGuide(FunctionKey.F3) = "行削除"
+            EnabledFunctions(FunctionKey.F9) = True
+            FunctionGuide(FunctionKey.F9) = "入力完了"
+            EnabledFunctions(FunctionKey.F12) = True
+            FunctionGuide(FunctionKey.F12) = "終了"
 
         Catch ex As Exception
             Util.ShowCriticalMessage(ex)
