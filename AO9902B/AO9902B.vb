@@ -16,11 +16,11 @@ Public Class AO9902B
         End If
 
         'ファンクション使用可否・ガイド
-        EnabledFunctions(9) = True
-        FunctionGuide(9) = "入力完了"
+        EnabledFunctions(FunctionKey.F9) = True
+        FunctionGuide(FunctionKey.F9) = "入力完了"
 
-        EnabledFunctions(12) = True
-        FunctionGuide(12) = "終了"
+        EnabledFunctions(FunctionKey.F12) = True
+        FunctionGuide(FunctionKey.F12) = "終了"
 
         txtFTPServer.Text = My.Settings.FTPServer
         txtUserID.Text = My.Settings.UserID
