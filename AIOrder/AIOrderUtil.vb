@@ -341,20 +341,20 @@ Public Class AIOrderUtil
                             ' Counts days from orderDate up to and including the next flagged
                             ' weekday, wrapping Saturday to Sunday. With Monday and Thursday
                             ' flagged and a Monday order date, the count is 3.
-                            Dim dates As DayOfWeek
+                            Dim nextWeekday As DayOfWeek
 
                             If orderDate.DayOfWeek <> DayOfWeek.Saturday Then
-                                dates = orderDate.DayOfWeek + 1
+                                nextWeekday = orderDate.DayOfWeek + 1
                             Else
-                                dates = DayOfWeek.Sunday
+                                nextWeekday = DayOfWeek.Sunday
                             End If
 
                             averageMultiple = 1
-                            While (srcRow("interval_value") And CInt(Math.Pow(2, dates))) = 0
-                                If dates <> DayOfWeek.Saturday Then
-                                    dates += 1
+                            While (srcRow("interval_value") And CInt(Math.Pow(2, nextWeekday))) = 0
+                                If nextWeekday <> DayOfWeek.Saturday Then
+                                    nextWeekday += 1
                                 Else
-                                    dates = DayOfWeek.Sunday
+                                    nextWeekday = DayOfWeek.Sunday
                                 End If
 
                                 averageMultiple = averageMultiple + 1
@@ -389,27 +389,27 @@ Public Class AIOrderUtil
                                     ' the gap that wraps from the last weekday to the first one is
                                     ' measured too. With Monday and Thursday, the set {1, 4, 8,
                                     ' 11} gives gaps 3, 4 and 3, so the longest is 4.
-                                    Dim tempSet As New SortedSet(Of Integer)
+                                    Dim orderDays As New SortedSet(Of Integer)
                                     For j As Integer = 0 To 6
                                         If Not (srcRow("interval_value") And CInt(Math.Pow(2, j))) = 0 Then
-                                            tempSet.Add(j)
-                                            tempSet.Add(j + 7)
+                                            orderDays.Add(j)
+                                            orderDays.Add(j + 7)
                                         End If
                                     Next
 
-                                    Dim longBLNum As Integer = 0
-                                    Dim lastBLNum As Integer = -1
-                                    For Each num As Integer In tempSet
-                                        If lastBLNum >= 0 Then
-                                            If (num - lastBLNum) > longBLNum Then longBLNum = (num - lastBLNum)
+                                    Dim maxGap As Integer = 0
+                                    Dim prevDay As Integer = -1
+                                    For Each d As Integer In orderDays
+                                        If prevDay >= 0 Then
+                                            If (d - prevDay) > maxGap Then maxGap = (d - prevDay)
                                         End If
-                                        lastBLNum = num
+                                        prevDay = d
                                     Next
 
                                     ' With no weekday bit set the gap stays 0, and no order is
                                     ' made.
-                                    If longBLNum > 0 Then
-                                        sumAIOrder = Util.CeilingZero((averageBase * longBLNum - prevRemaining - srcRow("today_arrive_planned")) / orderQuantityPerOrderUnit)
+                                    If maxGap > 0 Then
+                                        sumAIOrder = Util.CeilingZero((averageBase * maxGap - prevRemaining - srcRow("today_arrive_planned")) / orderQuantityPerOrderUnit)
                                     End If
                                 End If
                             End If
@@ -649,7 +649,7 @@ Public Class AIOrderUtil
     ''' sell_quantity1 is the oldest day and sell_quantity14 is yesterday. {14} is yesterday and
     ''' {16} is orderDate, both in yyyyMMdd; {15} is orderDate in yyyy-MM-dd. {20} and {21} are the
     ''' start date in yyyyMMdd and yyyy-MM-dd. Each table is compared using the placeholder whose
-    ''' format matches how it stores dates.
+    ''' format matches how it stores nextWeekday.
     ''' </summary>
     Private Shared Function CreateTableDataSQL(orderDate As DateTime, operationStart As DateTime, bumonCode As String, janCode As String) As String
         Dim condition As String = String.Empty
