@@ -649,7 +649,7 @@ Public Class AIOrderUtil
     ''' sell_quantity1 is the oldest day and sell_quantity14 is yesterday. {14} is yesterday and
     ''' {16} is orderDate, both in yyyyMMdd; {15} is orderDate in yyyy-MM-dd. {20} and {21} are the
     ''' start date in yyyyMMdd and yyyy-MM-dd. Each table is compared using the placeholder whose
-    ''' format matches how it stores nextWeekday.
+    ''' format matches how it stores dates.
     ''' </summary>
     Private Shared Function CreateTableDataSQL(orderDate As DateTime, operationStart As DateTime, bumonCode As String, janCode As String) As String
         Dim condition As String = String.Empty
