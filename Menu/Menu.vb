@@ -176,7 +176,7 @@ Public Class Menu
                 ' The clicked button is found by reference. A hidden button cannot be clicked, so
                 ' _menus(i) exists for any match. Program takes precedence over SubMenu, and
                 ' SubMenu over SpecialCommand; only the first non-empty one is acted on.
-                If sender Is DirectCast(_menuButtons(i), Object) Then
+                If sender Is _menuButtons(i) Then
                     ' プログラム実行
                     If Not _menus(i).Program = String.Empty Then
                         Dim psi As New ProcessStartInfo()
