@@ -109,19 +109,18 @@ Public Class DataGridViewRadioButtonCell
     End Sub
 
     Private Sub UpdateValues(ByVal columnIndex As Integer, ByVal rowIndex As Integer)
-        Dim cdraClicked As DataGridViewRadioButtonColumn = TryCast(Me.DataGridView.Columns(columnIndex), DataGridViewRadioButtonColumn)
+        Dim clickedColumn As DataGridViewRadioButtonColumn = TryCast(Me.DataGridView.Columns(columnIndex), DataGridViewRadioButtonColumn)
 
         For Each col As DataGridViewColumn In Me.DataGridView.Columns
             If TypeOf col Is DataGridViewRadioButtonColumn Then
-                Dim cdraEach As DataGridViewRadioButtonColumn = TryCast(col, DataGridViewRadioButtonColumn)
-                If cdraEach.GroupName = cdraClicked.GroupName Then
-                    Dim cellEach As DataGridViewCell = Me.DataGridView.Rows(rowIndex).Cells(col.Index)
-                    Dim bval As Boolean = cdraEach.Index = cdraClicked.Index
-                    If IsChecked(cellEach.Value) <> bval Then
-                        cellEach.Value = bval
-                        Dim dgvcea As New DataGridViewCellEventArgs(col.Index, rowIndex)
-                        Me.RaiseCellValueChanged(dgvcea)
-                        Me.DataGridView.InvalidateCell(cellEach)
+                Dim radioColumn As DataGridViewRadioButtonColumn = TryCast(col, DataGridViewRadioButtonColumn)
+                If radioColumn.GroupName = clickedColumn.GroupName Then
+                    Dim cell As DataGridViewCell = Me.DataGridView.Rows(rowIndex).Cells(col.Index)
+                    Dim isClickedColumn As Boolean = radioColumn.Index = clickedColumn.Index
+                    If IsChecked(cell.Value) <> isClickedColumn Then
+                        cell.Value = isClickedColumn
+                        Me.RaiseCellValueChanged(New DataGridViewCellEventArgs(col.Index, rowIndex))
+                        Me.DataGridView.InvalidateCell(cell)
                         Me.DataGridView.NotifyCurrentCellDirty(True)
                     End If
                 End If
