@@ -28,7 +28,7 @@ Public Class AO1011B
         Me.FunctionGuide(FunctionKey.F12) = "終了"
 
         'コンボボックスに部門一覧を読み込む
-        Call LoadBumonList()
+        LoadBumonList()
         ' A preset department is matched by Key and the list is then locked. If no item matches,
         ' the first item chosen by LoadBumonList stays selected and the list stays editable.
         If _bumonCode <> String.Empty Then
