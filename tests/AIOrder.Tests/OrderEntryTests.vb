@@ -212,6 +212,30 @@ Public Class OrderGridTests
             Assert.Equal(Today.AddDays(-7).ToString("yyyy-MM-dd"), grid.HeaderColumns(1).Headers(4).DisplayKey)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub KeypadPlusOnTheLastRowOrdersAndF9SavesAtOnce()
+        Using form As AIOrder.AO1011T = OpenGrid()
+            Dim grid As Cyrilor.PsGridView = Ctl(Of Cyrilor.PsGridView)(form, "psgOrderList")
+            PressKey(form, Keys.F1)
+            Dim last As Integer = grid.DataSource.Count - 1
+            Assert.Equal(Apple, grid.DataSource(last)("jan_code"))
+            ' today's order cell (column 12, tier 2) of the last row, scrolled into view and clicked
+            ' twice, as the editor takes keys under Mono
+            form.Height = 800
+            Dim scroll As HScrollBar = GetPrivate(grid, "hsbTableData")
+            scroll.Value = grid.HeaderColumns.Take(12).Sum(Function(c) c.Width)
+            Dim cell As New Point(10, (grid.HeaderColumns(0).Headers.Count + last * grid.FieldColumns(0).Fields.Count + 2) * 30 + 10)
+            ClickOn(GetPrivate(grid, "picTableData"), cell)
+            ClickOn(grid.Controls.OfType(Of TextBox).Single(), New Point(5, 5))
+            Using answers As New DialogAnswers
+                RunningProgram.Xdotool("key --delay 150 KP_Add F9")
+                Application.DoEvents()
+                Assert.Equal({"入力された内容を保存しました。"}, answers.Messages)
+            End Using
+        End Using
+        Assert.Equal({String.Format("{0}|1001|{1:yyyy-MM-dd}|{2:yyyy-MM-dd}|0|3", Apple, Today, Today.AddDays(2))}, Rows("select * from t_order"))
+    End Sub
 End Class
 
 Public Class AIOrderGridTests
