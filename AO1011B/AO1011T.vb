@@ -683,14 +683,11 @@ Public Class AO1011T
             ' The keypad plus key auto-calculates the current order cell.
             If column >= 12 AndAlso column <= 18 AndAlso tier = 2 Then
                 ' The edit is cancelled before OrderQuantityAutoCalc writes the row, and editing
-                ' then resumes one row down in the same column. On the last view row the grid takes
-                ' the focus instead, which under Mono the removed editor would keep.
+                ' then resumes one row down in the same column, unless this is the last view row.
                 psgOrderList.CancelEdit()
                 OrderQuantityAutoCalc(column, sourceRow)
                 If row < psgOrderList.DataSource.Count - 1 Then
                     psgOrderList.EnterEdit(row + 1, column, tier)
-                Else
-                    psgOrderList.Focus()
                 End If
             End If
         End If

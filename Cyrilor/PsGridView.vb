@@ -635,13 +635,22 @@ Public Class PsGridView
             End If
         End If
         ' A field without DisplayMember only closes the editor.
-        Me.Controls.Remove(_editBox)
+        RemoveEditBox()
         _editBox = Nothing
         _editRow = Integer.MinValue
         _editRawRow = Integer.MinValue
         _editColumn = Integer.MinValue
         _editTier = Integer.MinValue
         picTableData.Refresh()
+    End Sub
+    ''' <summary>
+    ''' Under Mono a removed editor keeps the keyboard focus, and the keys after it never reach the
+    ''' form, so the grid takes the focus the editor had.
+    ''' </summary>
+    Private Sub RemoveEditBox()
+        Dim editorFocused As Boolean = _editBox.Focused
+        Me.Controls.Remove(_editBox)
+        If editorFocused Then Me.Focus()
     End Sub
     ''' <summary>
     ''' Closes the editor without writing the text back.
@@ -654,7 +663,7 @@ Public Class PsGridView
            _editTier = Integer.MinValue Then
             Return
         End If
-        Me.Controls.Remove(_editBox)
+        RemoveEditBox()
         _editBox = Nothing
         _editRow = Integer.MinValue
         _editRawRow = Integer.MinValue
